@@ -1,0 +1,4 @@
+Partial Public Class Cadastro
+    Inherits Quaritix.QuaritixForm
+
+End Class

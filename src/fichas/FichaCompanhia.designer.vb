@@ -1,0 +1,635 @@
+Namespace fichas
+Partial Class FichaCompanhia
+    Inherits Quaritix.QuaritixForm
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents txIDCompanhia As System.Windows.Forms.TextBox
+    Friend WithEvents txNome As System.Windows.Forms.TextBox
+    Friend WithEvents btConfirmar As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents btFechar As System.Windows.Forms.Button
+    Friend WithEvents btNovo As System.Windows.Forms.Button
+    Friend WithEvents btActualizar As System.Windows.Forms.Button
+    Friend WithEvents dpDtCriacao As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents btAjuda As System.Windows.Forms.Button
+    Friend WithEvents tcTabulador As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txMail As System.Windows.Forms.TextBox
+    Friend WithEvents txWww As System.Windows.Forms.TextBox
+    Friend WithEvents txFax As System.Windows.Forms.TextBox
+    Friend WithEvents txTelemovel As System.Windows.Forms.TextBox
+    Friend WithEvents txTelefone As System.Windows.Forms.TextBox
+    Friend WithEvents txCodPostal As System.Windows.Forms.TextBox
+    Friend WithEvents txLocalidade As System.Windows.Forms.TextBox
+    Friend WithEvents txMorada As System.Windows.Forms.TextBox
+    Friend WithEvents txCampo3 As System.Windows.Forms.TextBox
+    Friend WithEvents txCampo2 As System.Windows.Forms.TextBox
+    Friend WithEvents txCampo1 As System.Windows.Forms.TextBox
+    Friend WithEvents txObservacoes As System.Windows.Forms.TextBox
+    Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents cbAgente As Quaritix.QuaritixComboBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txContribuinte As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txMediador As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents dgContactos As seguros.recursos.grelhaContactos
+    Friend WithEvents txNomeAbreviado As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso Not (components Is Nothing) Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.txIDCompanhia = New System.Windows.Forms.TextBox
+        Me.txNome = New System.Windows.Forms.TextBox
+        Me.btConfirmar = New System.Windows.Forms.Button
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.btFechar = New System.Windows.Forms.Button
+        Me.btNovo = New System.Windows.Forms.Button
+        Me.btActualizar = New System.Windows.Forms.Button
+        Me.dpDtCriacao = New System.Windows.Forms.DateTimePicker
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.btAjuda = New System.Windows.Forms.Button
+        Me.tcTabulador = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.txMail = New System.Windows.Forms.TextBox
+        Me.txWww = New System.Windows.Forms.TextBox
+        Me.txFax = New System.Windows.Forms.TextBox
+        Me.txTelemovel = New System.Windows.Forms.TextBox
+        Me.txTelefone = New System.Windows.Forms.TextBox
+        Me.txCodPostal = New System.Windows.Forms.TextBox
+        Me.txLocalidade = New System.Windows.Forms.TextBox
+        Me.txMorada = New System.Windows.Forms.TextBox
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.txMediador = New System.Windows.Forms.TextBox
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.txContribuinte = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.txCampo3 = New System.Windows.Forms.TextBox
+        Me.txCampo2 = New System.Windows.Forms.TextBox
+        Me.txCampo1 = New System.Windows.Forms.TextBox
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.txObservacoes = New System.Windows.Forms.TextBox
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.dgContactos = New seguros.recursos.grelhaContactos
+        Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.cbAgente = New seguros.Quaritix.QuaritixComboBox
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.txNomeAbreviado = New System.Windows.Forms.TextBox
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.tcTabulador.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabPage3.SuspendLayout()
+        Me.GroupBox2.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        CType(Me.dgContactos, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'txIDCompanhia
+        '
+        Me.txIDCompanhia.Location = New System.Drawing.Point(80, 6)
+        Me.txIDCompanhia.MaxLength = 10
+        Me.txIDCompanhia.Name = "txIDCompanhia"
+        Me.txIDCompanhia.Size = New System.Drawing.Size(56, 20)
+        Me.txIDCompanhia.TabIndex = 0
+        Me.txIDCompanhia.Text = ""
+        '
+        'txNome
+        '
+        Me.txNome.Location = New System.Drawing.Point(80, 32)
+        Me.txNome.MaxLength = 100
+        Me.txNome.Name = "txNome"
+        Me.txNome.Size = New System.Drawing.Size(312, 20)
+        Me.txNome.TabIndex = 2
+        Me.txNome.Text = ""
+        '
+        'btConfirmar
+        '
+        Me.btConfirmar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btConfirmar.Location = New System.Drawing.Point(172, 264)
+        Me.btConfirmar.Name = "btConfirmar"
+        Me.btConfirmar.TabIndex = 6
+        Me.btConfirmar.Text = "&Confirmar"
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(8, 8)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(72, 16)
+        Me.Label1.TabIndex = 7
+        Me.Label1.Text = "Companhia"
+        '
+        'btFechar
+        '
+        Me.btFechar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btFechar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btFechar.Location = New System.Drawing.Point(492, 264)
+        Me.btFechar.Name = "btFechar"
+        Me.btFechar.TabIndex = 10
+        Me.btFechar.Text = "&Fechar"
+        '
+        'btNovo
+        '
+        Me.btNovo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btNovo.Location = New System.Drawing.Point(252, 264)
+        Me.btNovo.Name = "btNovo"
+        Me.btNovo.TabIndex = 7
+        Me.btNovo.Text = "&Novo"
+        '
+        'btActualizar
+        '
+        Me.btActualizar.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btActualizar.Location = New System.Drawing.Point(332, 264)
+        Me.btActualizar.Name = "btActualizar"
+        Me.btActualizar.TabIndex = 8
+        Me.btActualizar.Text = "&Actualizar"
+        '
+        'dpDtCriacao
+        '
+        Me.dpDtCriacao.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.dpDtCriacao.Location = New System.Drawing.Point(472, 6)
+        Me.dpDtCriacao.Name = "dpDtCriacao"
+        Me.dpDtCriacao.Size = New System.Drawing.Size(88, 20)
+        Me.dpDtCriacao.TabIndex = 4
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(408, 8)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(64, 16)
+        Me.Label2.TabIndex = 20
+        Me.Label2.Text = "Dt.Criação"
+        '
+        'btAjuda
+        '
+        Me.btAjuda.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.btAjuda.Location = New System.Drawing.Point(412, 264)
+        Me.btAjuda.Name = "btAjuda"
+        Me.btAjuda.TabIndex = 9
+        Me.btAjuda.Text = "A&juda"
+        '
+        'tcTabulador
+        '
+        Me.tcTabulador.Controls.Add(Me.TabPage1)
+        Me.tcTabulador.Controls.Add(Me.TabPage3)
+        Me.tcTabulador.Controls.Add(Me.TabPage2)
+        Me.tcTabulador.Location = New System.Drawing.Point(8, 64)
+        Me.tcTabulador.Name = "tcTabulador"
+        Me.tcTabulador.SelectedIndex = 0
+        Me.tcTabulador.Size = New System.Drawing.Size(560, 192)
+        Me.tcTabulador.TabIndex = 5
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.txMail)
+        Me.TabPage1.Controls.Add(Me.txWww)
+        Me.TabPage1.Controls.Add(Me.txFax)
+        Me.TabPage1.Controls.Add(Me.txTelemovel)
+        Me.TabPage1.Controls.Add(Me.txTelefone)
+        Me.TabPage1.Controls.Add(Me.txCodPostal)
+        Me.TabPage1.Controls.Add(Me.txLocalidade)
+        Me.TabPage1.Controls.Add(Me.txMorada)
+        Me.TabPage1.Controls.Add(Me.Label10)
+        Me.TabPage1.Controls.Add(Me.Label9)
+        Me.TabPage1.Controls.Add(Me.Label8)
+        Me.TabPage1.Controls.Add(Me.Label7)
+        Me.TabPage1.Controls.Add(Me.Label6)
+        Me.TabPage1.Controls.Add(Me.Label5)
+        Me.TabPage1.Controls.Add(Me.Label4)
+        Me.TabPage1.Controls.Add(Me.Label3)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(552, 166)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Morada e contactos"
+        '
+        'txMail
+        '
+        Me.txMail.Location = New System.Drawing.Point(80, 136)
+        Me.txMail.MaxLength = 100
+        Me.txMail.Name = "txMail"
+        Me.txMail.Size = New System.Drawing.Size(456, 20)
+        Me.txMail.TabIndex = 7
+        Me.txMail.Text = ""
+        '
+        'txWww
+        '
+        Me.txWww.Location = New System.Drawing.Point(80, 112)
+        Me.txWww.MaxLength = 100
+        Me.txWww.Name = "txWww"
+        Me.txWww.Size = New System.Drawing.Size(456, 20)
+        Me.txWww.TabIndex = 6
+        Me.txWww.Text = ""
+        '
+        'txFax
+        '
+        Me.txFax.Location = New System.Drawing.Point(424, 88)
+        Me.txFax.MaxLength = 20
+        Me.txFax.Name = "txFax"
+        Me.txFax.Size = New System.Drawing.Size(112, 20)
+        Me.txFax.TabIndex = 5
+        Me.txFax.Text = ""
+        '
+        'txTelemovel
+        '
+        Me.txTelemovel.Location = New System.Drawing.Point(256, 88)
+        Me.txTelemovel.MaxLength = 20
+        Me.txTelemovel.Name = "txTelemovel"
+        Me.txTelemovel.Size = New System.Drawing.Size(112, 20)
+        Me.txTelemovel.TabIndex = 4
+        Me.txTelemovel.Text = ""
+        '
+        'txTelefone
+        '
+        Me.txTelefone.Location = New System.Drawing.Point(80, 88)
+        Me.txTelefone.MaxLength = 20
+        Me.txTelefone.Name = "txTelefone"
+        Me.txTelefone.Size = New System.Drawing.Size(112, 20)
+        Me.txTelefone.TabIndex = 3
+        Me.txTelefone.Text = ""
+        '
+        'txCodPostal
+        '
+        Me.txCodPostal.Location = New System.Drawing.Point(80, 64)
+        Me.txCodPostal.MaxLength = 50
+        Me.txCodPostal.Name = "txCodPostal"
+        Me.txCodPostal.Size = New System.Drawing.Size(456, 20)
+        Me.txCodPostal.TabIndex = 2
+        Me.txCodPostal.Text = ""
+        '
+        'txLocalidade
+        '
+        Me.txLocalidade.Location = New System.Drawing.Point(80, 40)
+        Me.txLocalidade.MaxLength = 50
+        Me.txLocalidade.Name = "txLocalidade"
+        Me.txLocalidade.Size = New System.Drawing.Size(456, 20)
+        Me.txLocalidade.TabIndex = 1
+        Me.txLocalidade.Text = ""
+        '
+        'txMorada
+        '
+        Me.txMorada.Location = New System.Drawing.Point(80, 16)
+        Me.txMorada.MaxLength = 100
+        Me.txMorada.Name = "txMorada"
+        Me.txMorada.Size = New System.Drawing.Size(456, 20)
+        Me.txMorada.TabIndex = 0
+        Me.txMorada.Text = ""
+        '
+        'Label10
+        '
+        Me.Label10.Location = New System.Drawing.Point(8, 136)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(72, 16)
+        Me.Label10.TabIndex = 15
+        Me.Label10.Text = "e-mail"
+        '
+        'Label9
+        '
+        Me.Label9.Location = New System.Drawing.Point(8, 112)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(72, 16)
+        Me.Label9.TabIndex = 14
+        Me.Label9.Text = "Internet"
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(378, 90)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(40, 16)
+        Me.Label8.TabIndex = 13
+        Me.Label8.Text = "Fax"
+        '
+        'Label7
+        '
+        Me.Label7.Location = New System.Drawing.Point(194, 90)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(62, 16)
+        Me.Label7.TabIndex = 12
+        Me.Label7.Text = "Telemóvel"
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(8, 88)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(72, 16)
+        Me.Label6.TabIndex = 11
+        Me.Label6.Text = "Telefone"
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(8, 64)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(72, 16)
+        Me.Label5.TabIndex = 10
+        Me.Label5.Text = "Cód.Postal"
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(8, 40)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(72, 16)
+        Me.Label4.TabIndex = 9
+        Me.Label4.Text = "Localidade"
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(8, 16)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(72, 16)
+        Me.Label3.TabIndex = 8
+        Me.Label3.Text = "Morada"
+        '
+        'TabPage3
+        '
+        Me.TabPage3.Controls.Add(Me.txMediador)
+        Me.TabPage3.Controls.Add(Me.Label17)
+        Me.TabPage3.Controls.Add(Me.txContribuinte)
+        Me.TabPage3.Controls.Add(Me.Label15)
+        Me.TabPage3.Controls.Add(Me.GroupBox2)
+        Me.TabPage3.Controls.Add(Me.GroupBox1)
+        Me.TabPage3.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage3.Name = "TabPage3"
+        Me.TabPage3.Size = New System.Drawing.Size(552, 166)
+        Me.TabPage3.TabIndex = 2
+        Me.TabPage3.Text = "Outros"
+        '
+        'txMediador
+        '
+        Me.txMediador.Location = New System.Drawing.Point(368, 8)
+        Me.txMediador.MaxLength = 50
+        Me.txMediador.Name = "txMediador"
+        Me.txMediador.Size = New System.Drawing.Size(168, 20)
+        Me.txMediador.TabIndex = 1
+        Me.txMediador.Text = ""
+        '
+        'Label17
+        '
+        Me.Label17.Location = New System.Drawing.Point(296, 8)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(64, 23)
+        Me.Label17.TabIndex = 19
+        Me.Label17.Text = "Mediador"
+        '
+        'txContribuinte
+        '
+        Me.txContribuinte.Location = New System.Drawing.Point(96, 8)
+        Me.txContribuinte.MaxLength = 12
+        Me.txContribuinte.Name = "txContribuinte"
+        Me.txContribuinte.Size = New System.Drawing.Size(168, 20)
+        Me.txContribuinte.TabIndex = 0
+        Me.txContribuinte.Text = ""
+        '
+        'Label15
+        '
+        Me.Label15.Location = New System.Drawing.Point(16, 8)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(72, 23)
+        Me.Label15.TabIndex = 17
+        Me.Label15.Text = "Contribuinte"
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.txCampo3)
+        Me.GroupBox2.Controls.Add(Me.txCampo2)
+        Me.GroupBox2.Controls.Add(Me.txCampo1)
+        Me.GroupBox2.Controls.Add(Me.Label13)
+        Me.GroupBox2.Controls.Add(Me.Label12)
+        Me.GroupBox2.Controls.Add(Me.Label11)
+        Me.GroupBox2.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.GroupBox2.Location = New System.Drawing.Point(280, 40)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(264, 96)
+        Me.GroupBox2.TabIndex = 3
+        Me.GroupBox2.TabStop = False
+        Me.GroupBox2.Text = "Compos auxiliares"
+        '
+        'txCampo3
+        '
+        Me.txCampo3.Location = New System.Drawing.Point(88, 64)
+        Me.txCampo3.MaxLength = 20
+        Me.txCampo3.Name = "txCampo3"
+        Me.txCampo3.Size = New System.Drawing.Size(168, 20)
+        Me.txCampo3.TabIndex = 2
+        Me.txCampo3.Text = ""
+        '
+        'txCampo2
+        '
+        Me.txCampo2.Location = New System.Drawing.Point(88, 40)
+        Me.txCampo2.MaxLength = 20
+        Me.txCampo2.Name = "txCampo2"
+        Me.txCampo2.Size = New System.Drawing.Size(168, 20)
+        Me.txCampo2.TabIndex = 1
+        Me.txCampo2.Text = ""
+        '
+        'txCampo1
+        '
+        Me.txCampo1.Location = New System.Drawing.Point(88, 16)
+        Me.txCampo1.MaxLength = 20
+        Me.txCampo1.Name = "txCampo1"
+        Me.txCampo1.Size = New System.Drawing.Size(168, 20)
+        Me.txCampo1.TabIndex = 0
+        Me.txCampo1.Text = ""
+        '
+        'Label13
+        '
+        Me.Label13.Location = New System.Drawing.Point(16, 64)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(64, 23)
+        Me.Label13.TabIndex = 11
+        Me.Label13.Text = "Campo 3"
+        '
+        'Label12
+        '
+        Me.Label12.Location = New System.Drawing.Point(16, 40)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(64, 23)
+        Me.Label12.TabIndex = 10
+        Me.Label12.Text = "Campo 2"
+        '
+        'Label11
+        '
+        Me.Label11.Location = New System.Drawing.Point(16, 16)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(64, 23)
+        Me.Label11.TabIndex = 9
+        Me.Label11.Text = "Campo 1"
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.txObservacoes)
+        Me.GroupBox1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.GroupBox1.Location = New System.Drawing.Point(8, 40)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(264, 96)
+        Me.GroupBox1.TabIndex = 2
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "Observações"
+        '
+        'txObservacoes
+        '
+        Me.txObservacoes.Location = New System.Drawing.Point(8, 16)
+        Me.txObservacoes.MaxLength = 500
+        Me.txObservacoes.Multiline = True
+        Me.txObservacoes.Name = "txObservacoes"
+        Me.txObservacoes.Size = New System.Drawing.Size(248, 72)
+        Me.txObservacoes.TabIndex = 0
+        Me.txObservacoes.Text = ""
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.dgContactos)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Size = New System.Drawing.Size(552, 166)
+        Me.TabPage2.TabIndex = 3
+        Me.TabPage2.Text = "Contactos"
+        '
+        'dgContactos
+        '
+        Me.dgContactos.CaptionVisible = False
+        Me.dgContactos.DataMember = ""
+        Me.dgContactos.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.dgContactos.Location = New System.Drawing.Point(8, 7)
+        Me.dgContactos.Name = "dgContactos"
+        Me.dgContactos.Size = New System.Drawing.Size(536, 152)
+        Me.dgContactos.TabIndex = 22
+        '
+        'ContextMenu1
+        '
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1})
+        '
+        'MenuItem1
+        '
+        Me.MenuItem1.Index = 0
+        Me.MenuItem1.Text = "Último &Utilizador"
+        '
+        'cbAgente
+        '
+        Me.cbAgente.Location = New System.Drawing.Point(200, 6)
+        Me.cbAgente.MaxLength = 255
+        Me.cbAgente.Name = "cbAgente"
+        Me.cbAgente.pLigacao = Nothing
+        Me.cbAgente.pMostraSoCampo2 = False
+        Me.cbAgente.pPodeSerNulo = False
+        Me.cbAgente.pSelectSQL = " "
+        Me.cbAgente.pTamanhoCampo = 4
+        Me.cbAgente.pValorInicialCampo1 = Nothing
+        Me.cbAgente.pValorInicialCampo2 = Nothing
+        Me.cbAgente.pWhereSQL = ""
+        Me.cbAgente.Size = New System.Drawing.Size(192, 21)
+        Me.cbAgente.TabIndex = 1
+        '
+        'Label14
+        '
+        Me.Label14.Location = New System.Drawing.Point(144, 8)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(48, 16)
+        Me.Label14.TabIndex = 22
+        Me.Label14.Text = "Agente"
+        '
+        'Label16
+        '
+        Me.Label16.Location = New System.Drawing.Point(8, 32)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(72, 16)
+        Me.Label16.TabIndex = 23
+        Me.Label16.Text = "Nome"
+        '
+        'txNomeAbreviado
+        '
+        Me.txNomeAbreviado.Location = New System.Drawing.Point(456, 32)
+        Me.txNomeAbreviado.MaxLength = 50
+        Me.txNomeAbreviado.Name = "txNomeAbreviado"
+        Me.txNomeAbreviado.TabIndex = 3
+        Me.txNomeAbreviado.Text = ""
+        '
+        'Label18
+        '
+        Me.Label18.Location = New System.Drawing.Point(400, 32)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(56, 23)
+        Me.Label18.TabIndex = 25
+        Me.Label18.Text = "Abreviado"
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'FichaCompanhia
+        '
+        Me.AcceptButton = Me.btConfirmar
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.CancelButton = Me.btFechar
+        Me.ClientSize = New System.Drawing.Size(576, 292)
+        Me.ContextMenu = Me.ContextMenu1
+        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.txNomeAbreviado)
+        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.cbAgente)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.tcTabulador)
+        Me.Controls.Add(Me.btAjuda)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.dpDtCriacao)
+        Me.Controls.Add(Me.btActualizar)
+        Me.Controls.Add(Me.btNovo)
+        Me.Controls.Add(Me.btFechar)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.btConfirmar)
+        Me.Controls.Add(Me.txNome)
+        Me.Controls.Add(Me.txIDCompanhia)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.Name = "FichaCompanhia"
+        Me.Text = "Companhia"
+        Me.tcTabulador.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage3.ResumeLayout(False)
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.TabPage2.ResumeLayout(False)
+        CType(Me.dgContactos, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
+End Namespace
