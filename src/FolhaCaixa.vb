@@ -36,7 +36,7 @@ Public Class FolhaCaixa
         _linhaBiblioteca = _dsApoio.Biblioteca.NewBibliotecaRow
         With _linhaBiblioteca
             .campoSQL = "" : .campoSQLCompleto = "" : .sinonimo = ""
-            .nome = "" : .formato = "" : .tipo = Funcoes.TiposCampo.Texto
+            .nome = "" : .formato = "" : .tipo = SqlDbType.NVarChar
             .alinhamento = 0 : .inicio = False : .soma = False
             .tamanho = 150
             .fromSQL = "" : .fromSQL1 = ""
@@ -116,9 +116,9 @@ Public Class FolhaCaixa
             .campoSQL = "IDCobranca"
             .campoSQLCompleto = strTabelaAux & "Cobrancas.IDCobranca"
             .nome = "Cobrança"
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .alinhamento = HorizontalAlignment.Right
             .tamanho = 60
-            .tipo = Funcoes.TiposCampo.Inteiro
+            .tipo = SqlDbType.Int
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
 
@@ -127,7 +127,7 @@ Public Class FolhaCaixa
             .campoSQL = "dtCobranca"
             .campoSQLCompleto = strTabelaAux & "Cobrancas.dtCobranca"
             .nome = "Dt.Cobrança"
-            .tipo = Funcoes.TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -137,8 +137,8 @@ Public Class FolhaCaixa
             .campoSQL = "Valor"
             .campoSQLCompleto = strTabelaAux & "Cobrancas.valor"
             .nome = "Valor"
-            .tipo = Funcoes.TiposCampo.Moeda
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -196,7 +196,7 @@ Public Class FolhaCaixa
             .campoSQL = "dtDoc"
             .campoSQLCompleto = strTabelaAux & "Cobrancas.dtDoc"
             .nome = "Dt.Documento"
-            .tipo = Funcoes.TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -209,7 +209,7 @@ Public Class FolhaCaixa
             ' not from its Cobrancas table.
             .campoSQLCompleto = strTabelaAux & ".arquivado"
             .nome = "Rec.arquivado"
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -219,7 +219,7 @@ Public Class FolhaCaixa
             .campoSQL = "directo"
             .campoSQLCompleto = strTabelaAux & ".directo"
             .nome = "Rec.directo"
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -229,7 +229,7 @@ Public Class FolhaCaixa
             .campoSQL = "aparecePrestacao"
             .campoSQLCompleto = strTabelaAux & "Cobrancas.aparecePrestacao"
             .nome = "Aparece prest."
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -271,9 +271,9 @@ Public Class FolhaCaixa
         With _linhaBiblioteca
             .campoSQL = "IDCaixa"
             .campoSQLCompleto = "caixa.IDCaixa"
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .alinhamento = HorizontalAlignment.Right
             .nome = "Caixa"
-            .tipo = Funcoes.TiposCampo.Inteiro
+            .tipo = SqlDbType.Int
             .tamanho = 60
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -283,7 +283,7 @@ Public Class FolhaCaixa
             .campoSQL = "dtCaixa"
             .campoSQLCompleto = "caixa.dtCaixa"
             .nome = "Dt.Caixa"
-            .tipo = Funcoes.TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -293,8 +293,8 @@ Public Class FolhaCaixa
             .campoSQL = "debito"
             .campoSQLCompleto = "caixa.debito"
             .nome = "Débito"
-            .tipo = Funcoes.TiposCampo.Moeda
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -306,8 +306,8 @@ Public Class FolhaCaixa
             .campoSQL = "credito"
             .campoSQLCompleto = "caixa.credito"
             .nome = "Crédito"
-            .tipo = Funcoes.TiposCampo.Moeda
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -345,7 +345,7 @@ Public Class FolhaCaixa
             .campoSQL = "dtDoc"
             .campoSQLCompleto = "caixa.dtDoc"
             .nome = "Dt.Documento"
-            .tipo = Funcoes.TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -356,7 +356,7 @@ Public Class FolhaCaixa
             .campoSQL = "prestacao"
             .campoSQLCompleto = "caixa.prestacao"
             .nome = "Próx.Prest."
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -366,7 +366,7 @@ Public Class FolhaCaixa
             .campoSQL = "arquivado"
             .campoSQLCompleto = "caixa.arquivado"
             .nome = "Arquivado"
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -376,7 +376,7 @@ Public Class FolhaCaixa
             .campoSQL = "directo"
             .campoSQLCompleto = "caixa.directo"
             .nome = "Directo"
-            .tipo = Funcoes.TiposCampo.YesNo
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -386,8 +386,8 @@ Public Class FolhaCaixa
             .campoSQL = "IDPrestacao"
             .campoSQLCompleto = "caixaPrestacao.IDPrestacao"
             .nome = "Prest.Contas"
-            .tipo = Funcoes.TiposCampo.Inteiro
-            .alinhamento = Funcoes.AlinhamentoColuna.Direita
+            .tipo = SqlDbType.Int
+            .alinhamento = HorizontalAlignment.Right
             .tamanho = 80
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)

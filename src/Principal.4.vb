@@ -40,7 +40,7 @@ Partial Public Class Principal
         Me.Text = AssemblyInfo.Title
 
         Funcoes._fmPrincipal = Me
-        Funcoes._neNotificarEstado = New seguros.recursos.notificarEstado(AddressOf Estado)
+        Funcoes._neNotificarEstado = New seguros.recursos.notificarEstado(Estado)
         Funcoes._lcLicenca = New seguros.recursos.Licenca(pLigacao, lbDemonstracao, lbDemoErro)
 
         Dim rrRegisto As New seguros.recursos.RegistryLocal

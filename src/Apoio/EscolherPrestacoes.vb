@@ -30,9 +30,9 @@ Public Class EscolherPrestacoes
             MessageBox.Show(txIDPrestacao.Text & " não é uma prestação de contas", AssemblyInfo.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
-        If Not BD.pLigacao.abrir() Then Exit Sub
+        If Not pLigacao.abrir() Then Exit Sub
         Dim cmmd As New SqlCommand("SELECT IDPrestacao FROM prestacao WHERE IDAgente = @IDAgente AND IDCompanhia = @IDCompanhia" & _
-                            " AND directos = @directos AND IDPrestacao = @IDPrestacao ORDER BY IDPrestacao", BD.pLigacao.conexao)
+                            " AND directos = @directos AND IDPrestacao = @IDPrestacao ORDER BY IDPrestacao", pLigacao.conexao)
         ' A Nothing agent or company becomes an empty string, so each parameter is given a value.
         cmmd.Parameters.AddWithValue("@IDAgente", If(_stAgente, String.Empty))
         cmmd.Parameters.AddWithValue("@IDCompanhia", If(_stCompanhia, String.Empty))
@@ -41,11 +41,11 @@ Public Class EscolherPrestacoes
         Dim resultado As New Consultar
         Dim idPrestacao
         If Not resultado.executarReader(cmmd, idPrestacao) Then
-            BD.pLigacao.fechar()
+            pLigacao.fechar()
             resultado.mostraErro(True)
             Exit Sub
         End If
-        BD.pLigacao.fechar()
+        pLigacao.fechar()
         ' With no matching row idPrestacao stays Nothing and CStr gives an empty string, which
         ' never equals the checked numeric text. The match is textual: "05" passes IsNumeric but
         ' fails if 5 is returned.

@@ -16,17 +16,17 @@ Public Class ExecutarSQL
     Private Sub btExecutar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btExecutar.Click
         ' Button2 makes No the default, so pressing Enter by mistake does not run the command.
         If MessageBox.Show("Quer mesmo executar o comando SQL?", AssemblyInfo.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
-        Dim cmmd As New SqlCommand(txSQL.Text, BD.pLigacao.conexao)
-        If Not BD.pLigacao.abrir() Then Exit Sub
+        Dim cmmd As New SqlCommand(txSQL.Text, pLigacao.conexao)
+        If Not pLigacao.abrir() Then Exit Sub
 
         Dim resultado As New Consultar
         If Not resultado.executarReader(cmmd) Then
             ' The connection is closed on failure as well as on success.
-            BD.pLigacao.fechar()
+            pLigacao.fechar()
             resultado.mostraErro(True)
             Exit Sub
         End If
-        BD.pLigacao.fechar()
+        pLigacao.fechar()
         MessageBox.Show("O comando foi executado com sucesso", AssemblyInfo.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
     End Sub

@@ -39,7 +39,7 @@ Public Class MudarRamo
             .pSelectSQL = "SELECT IDCompanhia, nomeAbreviado FROM companhias"
             ' Quotes in the agent ID are doubled because the value is joined into the WHERE text,
             ' not passed as a parameter.
-            .pWhereSQL = "IDAgente='" & Replace(Apoio.Funcoes._stIDAgente, "'", "''") & "'"
+            .pWhereSQL = "IDAgente='" & Replace(Funcoes._stIDAgente, "'", "''") & "'"
             .pValorInicialCampo1 = Nothing
             .pValorInicialCampo2 = Nothing
             Dim campoAux1 As New seguros.Quaritix.QuaritixComboBox._srCamposEstructura
@@ -111,10 +111,10 @@ Public Class MudarRamo
         comando = New SqlClient.SqlCommand(stSP, pLigacao.conexao)
         comando.CommandType = CommandType.StoredProcedure
         With comando.Parameters
-            .Add(Apoio.Funcoes.criarParametro("PIDAgente", SqlDbType.NVarChar, _stAgente))
-            .Add(Apoio.Funcoes.criarParametro("PIDCompanhia", SqlDbType.NVarChar, _stCompanhia))
-            .Add(Apoio.Funcoes.criarParametro("PIDRamo", SqlDbType.NVarChar, _stIDRamo))
-            .Add(Apoio.Funcoes.criarParametro(stNomeParametro, SqlDbType.NVarChar, stValor))
+            .Add(Funcoes.criarParametro("PIDAgente", SqlDbType.NVarChar, _stAgente))
+            .Add(Funcoes.criarParametro("PIDCompanhia", SqlDbType.NVarChar, _stCompanhia))
+            .Add(Funcoes.criarParametro("PIDRamo", SqlDbType.NVarChar, _stIDRamo))
+            .Add(Funcoes.criarParametro(stNomeParametro, SqlDbType.NVarChar, stValor))
         End With
         Consultar = New seguros.BD.Consultar
         If Consultar.executarReader(comando) = False Then

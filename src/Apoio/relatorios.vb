@@ -30,7 +30,7 @@ Public Class relatorios
         miMenu.Add(Me.miPropriedades.CloneMenu)
         miMenu.Add(Me.miApagar.CloneMenu)
 
-        mTexto("Escolha um relatório da lista para imprimir." & vbCrLf & _
+        Dicas.mTexto("Escolha um relatório da lista para imprimir." & vbCrLf & _
                 "Pode acrescentar mais relatórios à lista criados por si. Utilize o botão ""Configurações""")
 
     End Sub
@@ -83,8 +83,8 @@ Public Class relatorios
             .sinonimo = ""
             .nome = ""
             .formato = ""
-            .tipo = TiposCampo._varchar
-            .alinhamento = Alinhamento._esquerda
+            .tipo = SqlDbType.VarChar
+            .alinhamento = HorizontalAlignment.Left
             .inicio = False
             .soma = False
             .tamanho = 150
@@ -126,7 +126,7 @@ Public Class relatorios
         With _linhaBiblioteca
             .campoSQL = "mostraGrupos"
             .nome = "Mostrar grupos"
-            .tipo = TiposCampo._flag
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)
@@ -135,7 +135,7 @@ Public Class relatorios
         With _linhaBiblioteca
             .campoSQL = "sistema"
             .nome = "Sistema"
-            .tipo = TiposCampo._flag
+            .tipo = SqlDbType.Bit
             .tamanho = 40
         End With
         _dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)

@@ -268,4 +268,89 @@ Public Class NoKeyUpCombo : Inherits ComboBox
         MyBase.WndProc(m)
     End Sub
 End Class
+''' <summary>
+''' Plain-ComboBox twin of QuaritixDataGridComboBoxColumn: the combo is bound through DataSource,
+''' DisplayMember and ValueMember; the cell stores the ValueMember and shows the DisplayMember.
+''' </summary>
+Public Class DataGridComboBoxColumn
+    Inherits DataGridTextBoxColumn
+
+    Public ColumnComboBox As NoKeyUpCombo
+
+    Private _source As CurrencyManager
+    Private _rowNum As Integer
+    Private _isEditing As Boolean
+
+    Sub New()
+        Me.ColumnComboBox = New NoKeyUpCombo()
+        Me.ColumnComboBox.DropDownStyle = ComboBoxStyle.DropDownList
+        AddHandler Me.ColumnComboBox.Leave, AddressOf Me.LeaveComboBox
+        AddHandler Me.ColumnComboBox.SelectionChangeCommitted, AddressOf Me.ComboStartEditing
+    End Sub
+    Private Sub HandleScroll(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.ColumnComboBox.Visible Then Me.ColumnComboBox.Hide()
+    End Sub
+    Private Sub ComboStartEditing(ByVal sender As Object, ByVal e As EventArgs)
+        Me._isEditing = True
+        MyBase.ColumnStartedEditing(sender)
+    End Sub
+    Private Sub LeaveComboBox(ByVal sender As Object, ByVal e As EventArgs)
+        If _isEditing Then
+            Me.SetColumnValueAtRow(Me._source, Me._rowNum, Me.ColumnComboBox.SelectedValue)
+            Me._isEditing = False
+            Me.Invalidate()
+        End If
+        Me.ColumnComboBox.Hide()
+    End Sub
+
+    ' The combo takes the cell's place and shows the stored value's entry.
+    Protected Overrides Sub Edit(ByVal source As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer, ByVal bounds As System.Drawing.Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
+        MyBase.Edit(source, rowNum, bounds, [readOnly], instantText, cellIsVisible)
+        Me._rowNum = rowNum
+        Me._source = source
+
+        Me.ColumnComboBox.Parent = Me.TextBox.Parent
+        Me.ColumnComboBox.Location = Me.TextBox.Location
+        Me.ColumnComboBox.Size = New Size(Me.TextBox.Size.Width, Me.ColumnComboBox.Size.Height)
+
+        Dim obj As Object = MyBase.GetColumnValueAtRow(source, rowNum)
+        If IsNothing(obj) Or IsDBNull(obj) Then
+            Me.ColumnComboBox.SelectedIndex = -1
+        Else
+            Me.ColumnComboBox.SelectedValue = obj
+        End If
+
+        Me.TextBox.Visible = False
+        Me.ColumnComboBox.Visible = True
+        AddHandler Me.DataGridTableStyle.DataGrid.Scroll, AddressOf HandleScroll
+        Me.ColumnComboBox.BringToFront()
+        Me.ColumnComboBox.Focus()
+    End Sub
+
+    Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
+        If Me._isEditing Then
+            Me._isEditing = False
+            Me.SetColumnValueAtRow(dataSource, rowNum, Me.ColumnComboBox.SelectedValue)
+        End If
+        Return True
+    End Function
+
+    ' The cell shows the DisplayMember of the combo entry whose ValueMember is the stored value.
+    Protected Overrides Function GetColumnValueAtRow(ByVal source As CurrencyManager, ByVal rowNum As Integer) As Object
+        Dim obj As Object = MyBase.GetColumnValueAtRow(source, rowNum)
+        Dim dvLista As DataView = TryCast(Me.ColumnComboBox.DataSource, DataView)
+        If IsNothing(obj) Or IsDBNull(obj) Or dvLista Is Nothing Then Return obj
+
+        For Each drvLinha As DataRowView In dvLista
+            If drvLinha(Me.ColumnComboBox.ValueMember).ToString = obj.ToString Then Return drvLinha(Me.ColumnComboBox.DisplayMember)
+        Next
+        Return obj
+    End Function
+
+    Protected Overrides Sub SetColumnValueAtRow(ByVal source As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer, ByVal value As Object)
+        If IsNothing(value) Then value = System.DBNull.Value
+        MyBase.SetColumnValueAtRow(source, rowNum, value)
+    End Sub
+
+End Class
 End Namespace

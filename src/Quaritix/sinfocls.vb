@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports SortOrder = System.Windows.Forms.SortOrder
 Imports seguros.BD
 Namespace Quaritix
 ''' <summary>
@@ -481,7 +482,7 @@ Public Class QuaritixComboBox
     ''' built from the initial values. In DropDownList style it reloads the full list and then falls
     ''' through to select the initial value.
     ''' </summary>
-    Public Sub mPreencheLista(ByVal blInicio As Boolean)
+    Public Sub mPreencheLista(Optional ByVal blInicio As Boolean = True)
         If Not Me.DropDownStyle = ComboBoxStyle.DropDownList Then Me.Items.Clear()
 
         If blInicio Then

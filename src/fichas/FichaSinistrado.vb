@@ -143,7 +143,7 @@ Public Class FichaSinistrado
     End Sub
 
     Private Sub limparFormulario()
-        pModo = Quaritix.ModoEdicao.Adicionar
+        pModo = ModoEdicao.Adicionar
         ' Cleared before lerDetalhes so new detail rows default to IDSinistrado 0 until the save
         ' stamps the real key.
         _stIDSinistrado = Nothing
@@ -174,7 +174,7 @@ Public Class FichaSinistrado
         Else
             preencherControlos(Me.Controls, drAux)
             actualizaUltimaAccao(drAux, pUltimoUtilizador, pDtUltimaAlteracao)
-            pModo = Quaritix.ModoEdicao.Actualizar
+            pModo = ModoEdicao.Actualizar
             pPrimeiraChamada = False
         End If
         ' Always True, whatever the reader held.
@@ -294,7 +294,7 @@ Public Class FichaSinistrado
     Private Function prepararGravacao(ByRef scComando As System.Data.SqlClient.SqlCommand) As Boolean
         Dim stComando As String
 
-        If pModo = Quaritix.ModoEdicao.Adicionar Then
+        If pModo = ModoEdicao.Adicionar Then
             stComando = _stInsert
         Else
             stComando = _stUpdate
@@ -450,7 +450,7 @@ Public Class FichaSinistrado
                 If Not pIncrementaID Then
                     blresultado = cbRegistos.executarReader(scComando)
                 Else
-                    If pModo <> Quaritix.ModoEdicao.Adicionar Then
+                    If pModo <> ModoEdicao.Adicionar Then
                         blresultado = cbRegistos.executarReader(scComando)
                     End If
                 End If
@@ -474,7 +474,7 @@ Public Class FichaSinistrado
                         transaccaoSQL.Commit()
                         Dim idAux As New ArmazemIDs.IDsSinistrados(_stIDAgente, _stIDSinistrado)
                         Funcoes.registarAccoes(pLigacao, pModo, pJanela, idAux.pIDs)
-                        pModo = Quaritix.ModoEdicao.Actualizar
+                        pModo = ModoEdicao.Actualizar
 
                     Else
                         transaccaoSQL.Rollback()

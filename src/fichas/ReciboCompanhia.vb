@@ -168,7 +168,7 @@ Public Class ReciboCompanhia
 
     lbIRSValor.Text = dbIRS
     lbLiquido.Text = dbILiquido - dbIRS - dbImpostoSelo
-    txExtenso.Text = recursos.Extenso.a(CDbl(lbLiquido.Text))
+    txExtenso.Text = recursos.Extenso.Extenso(CDbl(lbLiquido.Text))
   End Sub
 
   Private Sub limparFormulario()

@@ -47,7 +47,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "caixa.IDCaixa"
             .nome = "Caixa"
             .alinhamento = 1
-            .tipo = tabTipo.inteiro
+            .tipo = SqlDbType.Int
             .inicio = True
             .tamanho = 60
             .obrigatorio = True
@@ -59,7 +59,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCaixa"
             .campoSQLCompleto = "caixa.dtCaixa"
             .nome = "Dt.Caixa"
-            .tipo = tabTipo.data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -94,7 +94,7 @@ Partial Public Class filtroUso
             .campoSQL = "debito"
             .campoSQLCompleto = "caixa.debito"
             .nome = "Débito"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' "N" is the .NET standard numeric format: 1234.5 shows as 1,234.50 under an en-US
             ' culture, with group separators and two decimals.
@@ -111,7 +111,7 @@ Partial Public Class filtroUso
             .campoSQL = "credito"
             .campoSQLCompleto = "caixa.credito"
             .nome = "Crédito"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .inicio = True
@@ -134,7 +134,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtDoc"
             .campoSQLCompleto = "caixa.dtDoc"
             .nome = "Dt.Documento"
-            .tipo = tabTipo.data
+            .tipo = SqlDbType.DateTime
             ' "d" is the .NET standard short date pattern, so only the date part is shown and its
             ' layout follows the current culture.
             .formato = "d"
@@ -148,7 +148,7 @@ Partial Public Class filtroUso
             .campoSQL = "prestacao"
             .campoSQLCompleto = "caixa.prestacao"
             .nome = "Próx.Prest."
-            .tipo = tabTipo.logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .tamanho = 40
         End With
@@ -159,7 +159,7 @@ Partial Public Class filtroUso
             .campoSQL = "arquivado"
             .campoSQLCompleto = "caixa.arquivado"
             .nome = "Arquivado"
-            .tipo = tabTipo.logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -172,7 +172,7 @@ Partial Public Class filtroUso
             .campoSQL = "directo"
             .campoSQLCompleto = "caixa.directo"
             .nome = "Directo"
-            .tipo = tabTipo.logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -185,7 +185,7 @@ Partial Public Class filtroUso
             .campoSQL = "IDPrestacao"
             .campoSQLCompleto = "caixaPrestacao.IDPrestacao"
             .nome = "Prest.Contas"
-            .tipo = tabTipo.inteiro
+            .tipo = SqlDbType.Int
             .alinhamento = 1
             .tamanho = 80
             ' The join uses all three keys that make up a cash entry (IDAgente, IDCaixa,
@@ -255,7 +255,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAlteracao"
             .campoSQLCompleto = "caixa.dtAlteracao"
             .nome = "Dt.Última alteração"
-            .tipo = tabTipo.data
+            .tipo = SqlDbType.DateTime
         End With
         addLinhaBiblioteca(True)
 
@@ -332,7 +332,7 @@ Partial Public Class filtroUso
             .campoSQL = "IDPrestacao"
             .campoSQLCompleto = "prestacao.IDPrestacao"
             .nome = "Prestação"
-            .tipo = tabTipo.inteiro
+            .tipo = SqlDbType.Int
             .alinhamento = 1
             .inicio = True
             .tamanho = 60
@@ -355,7 +355,7 @@ Partial Public Class filtroUso
             .hipotesesValores = "0:1:2"
             .nome = "T.Recibos"
             .sinonimo = "Directos"
-            .tipo = tabTipo.hipoteses
+            .tipo = SqlDbType.Int
             .inicio = True
             .tamanho = 60
             .obrigatorio = True
@@ -380,7 +380,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCriacao"
             .campoSQLCompleto = "prestacao.dtCriacao"
             .nome = "Dt.Criação"
-            .tipo = tabTipo.data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -392,7 +392,7 @@ Partial Public Class filtroUso
             .campoSQL = "premiosTotais"
             .campoSQLCompleto = "v_prestacoesPremiosTotais.premiosTotais"
             .nome = "Prémios - Totais"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' This is an INNER JOIN, so whenever it is applied, a prestacao row with no row in
             ' this view for the same agent, company, IDPrestacao and directos value is dropped
@@ -412,7 +412,7 @@ Partial Public Class filtroUso
             .campoSQL = "estornosTotais"
             .campoSQLCompleto = "v_prestacoesEstornosTotais.estornosTotais"
             .nome = "Estornos - Totais"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' Same four-key INNER JOIN pattern as the prémios totals view, with the same effect on
             ' prestacao rows that have no matching view row.
@@ -429,7 +429,7 @@ Partial Public Class filtroUso
             .campoSQL = "sinistrosTotais"
             .campoSQLCompleto = "v_prestacoesSinistrosTotais.sinistrosTotais"
             .nome = "Sinistros - Totais"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .fromSQL = "INNER JOIN v_prestacoesSinistrosTotais ON prestacao.IDAgente = v_prestacoesSinistrosTotais.IDAgente AND prestacao.IDCompanhia = v_prestacoesSinistrosTotais.IDCompanhia AND prestacao.IDPrestacao = v_prestacoesSinistrosTotais.IDPrestacao AND prestacao.directos = v_prestacoesSinistrosTotais.directos"
             .formato = "N"
@@ -444,7 +444,7 @@ Partial Public Class filtroUso
             .campoSQL = "estornosComissoes"
             .campoSQLCompleto = "v_prestacoesEstornosComissoes.estornosComissoes"
             .nome = "Estornos - Comissões"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .fromSQL = "INNER JOIN v_prestacoesEstornosComissoes ON prestacao.IDAgente = v_prestacoesEstornosComissoes.IDAgente AND prestacao.IDCompanhia = v_prestacoesEstornosComissoes.IDCompanhia AND prestacao.IDPrestacao = v_prestacoesEstornosComissoes.IDPrestacao AND prestacao.directos = v_prestacoesEstornosComissoes.directos"
             .formato = "N"
@@ -459,7 +459,7 @@ Partial Public Class filtroUso
             .campoSQL = "premiosComissoes"
             .campoSQLCompleto = "v_prestacoesPremiosComissoes.premiosComissoes"
             .nome = "Prémios - Comissões"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .fromSQL = "INNER JOIN v_prestacoesPremiosComissoes ON prestacao.IDAgente = v_prestacoesPremiosComissoes.IDAgente AND prestacao.IDCompanhia = v_prestacoesPremiosComissoes.IDCompanhia AND prestacao.IDPrestacao = v_prestacoesPremiosComissoes.IDPrestacao AND prestacao.directos = v_prestacoesPremiosComissoes.directos"
             .formato = "N"
@@ -474,7 +474,7 @@ Partial Public Class filtroUso
             .campoSQL = "caixaDebitos"
             .campoSQLCompleto = "v_prestacoesCaixaDebitos.caixaDebitos"
             .nome = "Caixa - Débitos"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .fromSQL = "INNER JOIN v_prestacoesCaixaDebitos ON prestacao.IDAgente = v_prestacoesCaixaDebitos.IDAgente AND prestacao.IDCompanhia = v_prestacoesCaixaDebitos.IDCompanhia AND prestacao.IDPrestacao = v_prestacoesCaixaDebitos.IDPrestacao AND prestacao.directos = v_prestacoesCaixaDebitos.directos"
             .formato = "N"
@@ -489,7 +489,7 @@ Partial Public Class filtroUso
             .campoSQL = "caixaCreditos"
             .campoSQLCompleto = "v_prestacoescaixaCreditos.caixaCreditos"
             .nome = "Caixa - Créditos"
-            .tipo = tabTipo.numero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' Same four-key INNER JOIN pattern as the other totals views; the view name's casing
             ' here differs from the others and must match in all five places on the line.
@@ -551,7 +551,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAlteracao"
             .campoSQLCompleto = "prestacao.dtAlteracao"
             .nome = "Dt.Última alteração"
-            .tipo = tabTipo.data
+            .tipo = SqlDbType.DateTime
         End With
         addLinhaBiblioteca(True)
 

@@ -189,7 +189,7 @@ Partial Public Class filtroUso
             .campoSQL = "dt" & sNomeTipo
             .campoSQLCompleto = sTableSQL & ".dt" & sNomeTipo
             .nome = "Dt." & sNomeTipoQ
-            .tipo = TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -331,7 +331,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAprovacao"
             .campoSQLCompleto = "propostasAprovacoes.dtAprovacao"
             .nome = "Dt.Aprovação"
-            .tipo = TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -466,7 +466,7 @@ Partial Public Class filtroUso
             .campoSQL = "IDRecibo"
             .campoSQLCompleto = "recibosCompanhias.IDRecibo"
             .nome = "Recibo"
-            .tipo = TiposCampo.Inteiro
+            .tipo = SqlDbType.Int
             .alinhamento = 1
             .inicio = True
             .tamanho = 60
@@ -479,7 +479,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtRecibo"
             .campoSQLCompleto = "recibosCompanhias.dtRecibo"
             .nome = "Dt.Recibo"
-            .tipo = TiposCampo.Data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -490,7 +490,7 @@ Partial Public Class filtroUso
             .campoSQL = "iliquido"
             .campoSQLCompleto = "recibosCompanhias.iliquido"
             .nome = "Ilíquido"
-            .tipo = TiposCampo.doublePrecisao
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' "N" formats with the current culture's group separator and decimal digits.
             .formato = "N"
@@ -507,7 +507,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibosCompanhias.irs/100"
             .sinonimo = "irs"
             .nome = "Tx.IRS"
-            .tipo = TiposCampo.doublePrecisao
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "0.0000%"
             .tamanho = 90
@@ -522,7 +522,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibosCompanhias.iliquido * recibosCompanhias.irs/100"
             .sinonimo = "irsValor"
             .nome = "IRS"
-            .tipo = TiposCampo.doublePrecisao
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .tamanho = 90
@@ -534,7 +534,7 @@ Partial Public Class filtroUso
             .campoSQL = "impostoSelo"
             .campoSQLCompleto = "recibosCompanhias.impostoSelo"
             .nome = "Imposto de selo"
-            .tipo = TiposCampo.doublePrecisao
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .tamanho = 90
@@ -550,7 +550,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibosCompanhias.iliquido - recibosCompanhias.iliquido * recibosCompanhias.irs/100 - recibosCompanhias.impostoSelo"
             .sinonimo = "liquido"
             .nome = "Líquido"
-            .tipo = TiposCampo.doublePrecisao
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .inicio = True
@@ -595,7 +595,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAlteracao"
             .campoSQLCompleto = "recibosCompanhias.dtAlteracao"
             .nome = "Dt.Última alteração"
-            .tipo = TiposCampo.Data
+            .tipo = SqlDbType.DateTime
         End With
         addLinhaBiblioteca(True)
 

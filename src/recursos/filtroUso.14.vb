@@ -21,7 +21,7 @@ Namespace recursos
                 .campoSQL = "dtAccao"
                 .campoSQLCompleto = "accoes.dtAccao"
                 .nome = "Dt.Acção"
-                .tipo = FiltroTiposCampo.Datas
+                .tipo = SqlDbType.DateTime
                 .inicio = True
                 .tamanho = 70
             End With
@@ -42,7 +42,7 @@ Namespace recursos
                 ' campoSQL holds a CASE expression rather than a column, so sinonimo gives the
                 ' field a plain name.
                 .sinonimo = "Accao"
-                .tipo = FiltroTiposCampo.Listas
+                .tipo = SqlDbType.Int
                 .inicio = True
                 .aceitaSempreTexto = True
             End With
@@ -108,7 +108,7 @@ Namespace recursos
                 .campoSQL = "dtCriacao"
                 .campoSQLCompleto = "colaboradores.dtCriacao"
                 .nome = "Dt.Criação"
-                .tipo = FiltroTiposCampo.Datas
+                .tipo = SqlDbType.DateTime
                 .inicio = True
                 .tamanho = 70
             End With
@@ -131,7 +131,7 @@ Namespace recursos
                 .campoSQLCompleto = "colaboradores.activo"
                 .nome = "Activo"
                 ' Activo, Administrador and Registar acções are all S/N boolean fields.
-                .tipo = FiltroTiposCampo.BoolenoSN
+                .tipo = SqlDbType.Bit
                 .obrigatorio = True
                 .inicio = True
                 .tamanho = 40
@@ -143,7 +143,7 @@ Namespace recursos
                 .campoSQL = "administrador"
                 .campoSQLCompleto = "colaboradores.administrador"
                 .nome = "Administrador"
-                .tipo = FiltroTiposCampo.BoolenoSN
+                .tipo = SqlDbType.Bit
                 .tamanho = 40
                 .inicio = True
             End With
@@ -154,7 +154,7 @@ Namespace recursos
                 .campoSQL = "registarAccoes"
                 .campoSQLCompleto = "colaboradores.registarAccoes"
                 .nome = "Registar acções"
-                .tipo = FiltroTiposCampo.BoolenoSN
+                .tipo = SqlDbType.Bit
                 .tamanho = 40
                 .inicio = True
             End With
@@ -264,7 +264,7 @@ Namespace recursos
                 .campoSQL = "contribuinte"
                 .campoSQLCompleto = "colaboradores.contribuinte"
                 .nome = "Contribuinte"
-                .tipo = FiltroTiposCampo.Textos
+                .tipo = SqlDbType.NVarChar
             End With
             addLinhaBiblioteca(True)
 
@@ -319,7 +319,7 @@ Namespace recursos
                 .campoSQL = "dtAlteracao"
                 .campoSQLCompleto = "colaboradores.dtAlteracao"
                 .nome = "Dt.Última alteração"
-                .tipo = FiltroTiposCampo.Datas
+                .tipo = SqlDbType.DateTime
             End With
             addLinhaBiblioteca(True)
         End Sub
@@ -348,7 +348,7 @@ Namespace recursos
                 .campoSQL = "dtCriacao"
                 .campoSQLCompleto = "grupos.dtCriacao"
                 .nome = "Dt.Criação"
-                .tipo = FiltroTiposCampo.Datas
+                .tipo = SqlDbType.DateTime
                 .inicio = True
                 .tamanho = 70
             End With
@@ -369,7 +369,7 @@ Namespace recursos
                 .campoSQL = "activo"
                 .campoSQLCompleto = "grupos.activo"
                 .nome = "Activo"
-                .tipo = FiltroTiposCampo.BoolenoSN
+                .tipo = SqlDbType.Bit
                 .obrigatorio = True
                 .inicio = True
                 .tamanho = 40

@@ -219,7 +219,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtSinistro"
             .campoSQLCompleto = "participacoes.dtSinistro"
             .nome = "Dt.Sinistro"
-            .tipo = gTipos.Data
+            .tipo = SqlDbType.DateTime
             ' INNER JOIN drops any participacoes_sinistrados row with no matching participacoes
             ' row. The match uses all five key columns (agent, participation, company, policy,
             ' branch); leaving one out can pair a victim with another participation. The same text
@@ -239,7 +239,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtParticipacao"
             .campoSQLCompleto = "participacoes.dtParticipacao"
             .nome = "Dt.Participação"
-            .tipo = gTipos.Data
+            .tipo = SqlDbType.DateTime
             .fromSQL = "INNER JOIN participacoes ON " & _
                 "participacoes_sinistrados.IDAgente = participacoes.IDAgente AND " & _
                 "participacoes_sinistrados.IDParticipacao = participacoes.IDParticipacao AND " & _

@@ -4,12 +4,6 @@ Namespace recursos
 Partial Public Class filtroUso
 
     ''' <summary>
-    ''' Working row that each block of mCriarBiblioPropostas fills through With.
-    ''' </summary>
-    Public Property pLinhaBiblioteca() As dsApoio.BibliotecaRow
-    Public Property pTablaSQL() As String
-    Public Property pCampoSQLMax() As String
-    ''' <summary>
     ''' Registers every column offered for proposals, in the order written here. Each block fills
     ''' pLinhaBiblioteca between novaLinhaBiblioteca and addLinhaBiblioteca, so the property must
     ''' not be reassigned inside a block.

@@ -82,7 +82,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCriacao"
             .campoSQLCompleto = "recibos.dtCriacao"
             .nome = "Dt.Criação"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -163,8 +163,8 @@ Partial Public Class filtroUso
             .campoSQL = "premioSimples"
             .campoSQLCompleto = "recibos.premioSimples"
             .nome = "Prémio Simples"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             ' "N" is the .NET standard numeric format, with group separators and culture-dependent
             ' decimals. For example, 1234.5 shows as "1,234.50" under en-US.
             .formato = "N"
@@ -178,8 +178,8 @@ Partial Public Class filtroUso
             .campoSQL = "premioComercial"
             .campoSQLCompleto = "recibos.premioComercial"
             .nome = "Prémio Comercial"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -191,8 +191,8 @@ Partial Public Class filtroUso
             .campoSQL = "premioTotal"
             .campoSQLCompleto = "recibos.premioTotal"
             .nome = "Prémio Total"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .inicio = True
             .soma = True
@@ -205,8 +205,8 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoAngariacao"
             .campoSQLCompleto = "recibos.comissaoAngariacao"
             .nome = "Comissão Angariação"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -218,8 +218,8 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoCobranca"
             .campoSQLCompleto = "recibos.comissaoCobranca"
             .nome = "Comissão Cobrança"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -231,8 +231,8 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoCorretagem"
             .campoSQLCompleto = "recibos.comissaoCorretagem"
             .nome = "Comissão Corretagem"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .soma = True
             .tamanho = 90
@@ -253,8 +253,8 @@ Partial Public Class filtroUso
             .campoSQLCrystalCompleto = "{recibos.comissaoAngariacao} + {recibos.comissaoCobranca} + {recibos.comissaoCorretagem}"
             .sinonimo = "TotalComissao"
             .nome = "Comissão - total"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             .formato = "N"
             .inicio = True
             .soma = True
@@ -270,7 +270,7 @@ Partial Public Class filtroUso
             .nome = "Dt.Limite pag."
             ' "d" is the .NET short date format, so the time part of these dates is not shown.
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -281,7 +281,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibos.dtInicioPeriodo"
             .nome = "Dt.Inicio período"
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -292,7 +292,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibos.dtFimPeriodo"
             .nome = "Dt.Fim período"
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -303,7 +303,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibos.dtLivre1"
             .nome = "Dt.Livre 1"
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -314,7 +314,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibos.dtLivre2"
             .nome = "Dt.Livre 2"
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -325,7 +325,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "recibos.dtLivre3"
             .nome = "Dt.Livre 3"
             .formato = "d"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .tamanho = 70
         End With
         Me.addLinhaBiblioteca(True)
@@ -335,7 +335,7 @@ Partial Public Class filtroUso
             .campoSQL = "prestacao"
             .campoSQLCompleto = "recibos.prestacao"
             .nome = "Próx.Prest."
-            .tipo = TiposCampo._Logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .tamanho = 40
         End With
@@ -346,7 +346,7 @@ Partial Public Class filtroUso
             .campoSQL = "arquivado"
             .campoSQLCompleto = "recibos.arquivado"
             .nome = "Arquivado"
-            .tipo = TiposCampo._Logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -358,7 +358,7 @@ Partial Public Class filtroUso
             .campoSQL = "directo"
             .campoSQLCompleto = "recibos.directo"
             .nome = "Directo"
-            .tipo = TiposCampo._Logico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -370,7 +370,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCobranca"
             .campoSQLCompleto = "v_recibosUltimaCobranca.dtCobranca"
             .nome = "Dt.Últ.Cobrança"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             ' The view is matched on all five key columns. A LEFT OUTER JOIN keeps receipts with
             ' no collection, leaving dtCobranca NULL for them.
             .fromSQL = "LEFT OUTER JOIN v_recibosUltimaCobranca ON recibos.IDRecibo = v_recibosUltimaCobranca.IDRecibo AND recibos.IDAgente = v_recibosUltimaCobranca.IDAgente AND recibos.IDApolice = v_recibosUltimaCobranca.IDApolice AND recibos.IDRamo = v_recibosUltimaCobranca.IDRamo AND recibos.IDCompanhia = v_recibosUltimaCobranca.IDCompanhia"
@@ -383,8 +383,8 @@ Partial Public Class filtroUso
             .campoSQL = "IDPrestacao"
             .campoSQLCompleto = "recibosPrestacao.IDPrestacao"
             .nome = "Prest.Contas"
-            .tipo = TiposCampo._INTEIRO
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Int
+            .alinhamento = HorizontalAlignment.Right
             .tamanho = 80
             ' Under standard SQL, a receipt with more than one matching recibosPrestacao row comes
             ' back once per match. Every summed column selected with it is then counted that many
@@ -398,7 +398,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtDevolucao"
             .campoSQLCompleto = "recibosDevolucoes.dtDevolucao"
             .nome = "Dt.Devolução"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             ' Keyed on the same five columns as the accounts join, with the same one-row-per-match
             ' result when several returns exist.
@@ -413,7 +413,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "pagamentos.nome"
             .sinonimo = "Pagamento"
             .nome = "Pagamento"
-            .tipo = TiposCampo._Automatico
+            .tipo = SqlDbType.NVarChar
             ' The payment name takes two chained joins: first apolices on the four policy keys,
             ' then pagamentos through apolices.IDPagamento. The second join cannot come before the
             ' first in this string.
@@ -426,7 +426,7 @@ Partial Public Class filtroUso
             .campoSQL = "detalhesPagamento"
             .campoSQLCompleto = "apo.detalhesPagamento"
             .nome = "Pagamento - detalhes"
-            .tipo = TiposCampo._Automatico
+            .tipo = SqlDbType.NVarChar
             .tamanho = 300
             ' apolices is aliased apo here, unlike the unaliased join on the Pagamento column.
             ' That lets both join texts sit in one FROM without naming apolices twice. The four
@@ -440,7 +440,7 @@ Partial Public Class filtroUso
             .campoSQL = "moradaPagamento"
             .campoSQLCompleto = "apo.moradaPagamento"
             .nome = "Pagamento - morada"
-            .tipo = TiposCampo._Automatico
+            .tipo = SqlDbType.NVarChar
             .tamanho = 300
             .fromSQL = "LEFT OUTER JOIN apolices apo ON recibos.IDAgente = apo.IDAgente AND recibos.IDApolice = apo.IDApolice AND recibos.IDCompanhia = apo.IDCompanhia AND recibos.IDRamo = apo.IDRamo"
         End With
@@ -451,7 +451,7 @@ Partial Public Class filtroUso
             .campoSQL = "localidadePagamento"
             .campoSQLCompleto = "apo.localidadePagamento"
             .nome = "Pagamento - localidade"
-            .tipo = TiposCampo._Automatico
+            .tipo = SqlDbType.NVarChar
             .tamanho = 300
             .fromSQL = "LEFT OUTER JOIN apolices apo ON recibos.IDAgente = apo.IDAgente AND recibos.IDApolice = apo.IDApolice AND recibos.IDCompanhia = apo.IDCompanhia AND recibos.IDRamo = apo.IDRamo"
         End With
@@ -462,7 +462,7 @@ Partial Public Class filtroUso
             .campoSQL = "codPostalPagamento"
             .campoSQLCompleto = "apo.codPostalPagamento"
             .nome = "Pagamento - cód.Postal"
-            .tipo = TiposCampo._Automatico
+            .tipo = SqlDbType.NVarChar
             .tamanho = 300
             .fromSQL = "LEFT OUTER JOIN apolices apo ON recibos.IDAgente = apo.IDAgente AND recibos.IDApolice = apo.IDApolice AND recibos.IDCompanhia = apo.IDCompanhia AND recibos.IDRamo = apo.IDRamo"
         End With
@@ -534,7 +534,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAlteracao"
             .campoSQLCompleto = "recibos.dtAlteracao"
             .nome = "Dt.Última alteração"
-            .tipo = TiposCampo._Data
+            .tipo = SqlDbType.DateTime
         End With
         Me.addLinhaBiblioteca(True)
 
@@ -544,8 +544,8 @@ Partial Public Class filtroUso
             ' Em divida shows only what the v_premiosDivida view returns for each receipt.
             .campoSQLCompleto = "v_premiosDivida.divida"
             .nome = "Em divida"
-            .tipo = TiposCampo._Moeda
-            .alinhamento = TextAlign.MiddleRight
+            .tipo = SqlDbType.Money
+            .alinhamento = HorizontalAlignment.Right
             ' This is the only INNER JOIN in the library. Under standard SQL, any receipt without
             ' a row in v_premiosDivida drops out of the result whenever this column is part of the
             ' query.

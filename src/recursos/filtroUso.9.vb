@@ -92,7 +92,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCriacao"
             .campoSQLCompleto = "sinistros.dtCriacao"
             .nome = "Dt.Criação"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .inicio = True
             .tamanho = 70
         End With
@@ -193,7 +193,7 @@ Partial Public Class filtroUso
             .campoSQL = "premioSimples"
             .campoSQLCompleto = "sinistros.premioSimples"
             .nome = "Prémio Simples"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .soma = True
@@ -206,7 +206,7 @@ Partial Public Class filtroUso
             .campoSQL = "premioComercial"
             .campoSQLCompleto = "sinistros.premioComercial"
             .nome = "Prémio Comercial"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .soma = True
@@ -220,7 +220,7 @@ Partial Public Class filtroUso
             .campoSQLCompleto = "sinistros.premioTotal"
             .sinonimo = "PremioTotal"
             .nome = "Prémio Total"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .inicio = True
@@ -234,7 +234,7 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoAngariacao"
             .campoSQLCompleto = "sinistros.comissaoAngariacao"
             .nome = "Comissão Angariação"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .soma = True
@@ -247,7 +247,7 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoCobranca"
             .campoSQLCompleto = "sinistros.comissaoCobranca"
             .nome = "Comissão Cobrança"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .soma = True
@@ -260,7 +260,7 @@ Partial Public Class filtroUso
             .campoSQL = "comissaoCorretagem"
             .campoSQLCompleto = "sinistros.comissaoCorretagem"
             .nome = "Comissão Corretagem"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .soma = True
@@ -283,7 +283,7 @@ Partial Public Class filtroUso
             .campoSQLCrystalCompleto = "{sinistros.comissaoAngariacao} + {sinistros.comissaoCobranca} + {sinistros.comissaoCorretagem}"
             .sinonimo = "TotalComissao"
             .nome = "Comissão - total"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .formato = "N"
             .inicio = True
@@ -300,7 +300,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtLimitePagamento"
             .campoSQLCompleto = "sinistros.dtLimitePagamento"
             .nome = "Dt.Limite pag."
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             ' "d" matches the .NET short date pattern. dtCriacao and dtAlteracao are date fields
             ' but set no formato.
             .formato = "d"
@@ -313,7 +313,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtInicioPeriodo"
             .campoSQLCompleto = "sinistros.dtInicioPeriodo"
             .nome = "Dt.Inicio período"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -324,7 +324,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtFimPeriodo"
             .campoSQLCompleto = "sinistros.dtFimPeriodo"
             .nome = "Dt.Fim período"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -335,7 +335,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtLivre1"
             .campoSQLCompleto = "sinistros.dtLivre1"
             .nome = "Dt.Livre 1"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -346,7 +346,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtLivre2"
             .campoSQLCompleto = "sinistros.dtLivre2"
             .nome = "Dt.Livre 2"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -357,7 +357,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtLivre3"
             .campoSQLCompleto = "sinistros.dtLivre3"
             .nome = "Dt.Livre 3"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .formato = "d"
             .tamanho = 70
         End With
@@ -368,7 +368,7 @@ Partial Public Class filtroUso
             .campoSQL = "prestacao"
             .campoSQLCompleto = "sinistros.prestacao"
             .nome = "Próx.Prest."
-            .tipo = eTipoCampo.cCampoLogico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .tamanho = 40
         End With
@@ -379,7 +379,7 @@ Partial Public Class filtroUso
             .campoSQL = "arquivado"
             .campoSQLCompleto = "sinistros.arquivado"
             .nome = "Arquivado"
-            .tipo = eTipoCampo.cCampoLogico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -391,7 +391,7 @@ Partial Public Class filtroUso
             .campoSQL = "directo"
             .campoSQLCompleto = "sinistros.directo"
             .nome = "Directo"
-            .tipo = eTipoCampo.cCampoLogico
+            .tipo = SqlDbType.Bit
             .inicio = True
             .obrigatorio = True
             .tamanho = 40
@@ -404,7 +404,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtCobranca"
             .campoSQLCompleto = "v_sinistrosUltimaCobranca.dtCobranca"
             .nome = "Dt.Últ.Cobrança"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             ' The view is matched on all five identifiers: claim, agent, policy, branch and
             ' company.
             .fromSQL = "LEFT OUTER JOIN v_sinistrosUltimaCobranca ON sinistros.IDSinistro = v_sinistrosUltimaCobranca.IDSinistro AND sinistros.IDAgente = v_sinistrosUltimaCobranca.IDAgente" & _
@@ -419,7 +419,7 @@ Partial Public Class filtroUso
             .campoSQL = "IDPrestacao"
             .campoSQLCompleto = "sinistrosPrestacao.IDPrestacao"
             .nome = "Prest.Contas"
-            .tipo = eTipoCampo.cCampoNumero
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             .tamanho = 80
             ' Matched on the same five identifiers as the last-collection view above.
@@ -435,7 +435,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtDevolucao"
             .campoSQLCompleto = "sinistrosDevolucoes.dtDevolucao"
             .nome = "Dt.Devolução"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .fromSQL = "LEFT OUTER JOIN sinistrosDevolucoes ON sinistros.IDAgente = sinistrosDevolucoes.IDAgente AND sinistros.IDSinistro = sinistrosDevolucoes.IDSinistro AND sinistros.IDCompanhia = sinistrosDevolucoes.IDCompanhia AND sinistros.IDApolice = sinistrosDevolucoes.IDApolice AND sinistros.IDRamo = sinistrosDevolucoes.IDRamo"
             .tamanho = 70
         End With
@@ -450,7 +450,7 @@ Partial Public Class filtroUso
             .nome = "Participação"
             ' IDParticipacao is read from sinistros itself and needs no join. The processo and
             ' date fields that follow come from participacoes instead.
-            .tipo = eTipoCampo.cTexto
+            .tipo = SqlDbType.NVarChar
             .inicio = True
         End With
         addLinhaBiblioteca(True)
@@ -461,7 +461,7 @@ Partial Public Class filtroUso
             .campoSQL = "processo"
             .campoSQLCompleto = "participacoes.processo"
             .nome = "Processo"
-            .tipo = eTipoCampo.cTexto
+            .tipo = SqlDbType.NVarChar
             ' participacoes is matched on IDParticipacao plus agent, company, policy and branch;
             ' IDSinistro is not used. The same join text is repeated for dtParticipacao and
             ' dtSinistro; keep the three identical.
@@ -477,7 +477,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtParticipacao"
             .campoSQLCompleto = "participacoes.dtParticipacao"
             .nome = "Dt.Participação"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .fromSQL = "LEFT OUTER JOIN participacoes ON sinistros.IDAgente = participacoes.IDAgente" & _
                       " AND sinistros.IDParticipacao = participacoes.IDParticipacao AND sinistros.IDCompanhia = participacoes.IDCompanhia" & _
                       " And sinistros.IDApolice = participacoes.IDApolice And sinistros.IDRamo = participacoes.IDRamo"
@@ -491,7 +491,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtSinistro"
             .campoSQLCompleto = "participacoes.dtSinistro"
             .nome = "Dt.Sinistro"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
             .fromSQL = "LEFT OUTER JOIN participacoes ON sinistros.IDAgente = participacoes.IDAgente" & _
                       " AND sinistros.IDParticipacao = participacoes.IDParticipacao AND sinistros.IDCompanhia = participacoes.IDCompanhia" & _
                       " And sinistros.IDApolice = participacoes.IDApolice And sinistros.IDRamo = participacoes.IDRamo"
@@ -635,7 +635,7 @@ Partial Public Class filtroUso
             .campoSQL = "dtAlteracao"
             .campoSQLCompleto = "sinistros.dtAlteracao"
             .nome = "Dt.Última alteração"
-            .tipo = eTipoCampo.cCampoData
+            .tipo = SqlDbType.DateTime
         End With
         addLinhaBiblioteca(True)
 
@@ -646,7 +646,7 @@ Partial Public Class filtroUso
             .campoSQL = "divida"
             .campoSQLCompleto = "v_sinistrosDivida.divida"
             .nome = "Em divida"
-            .tipo = eTipoCampo.cCampoDecimal
+            .tipo = SqlDbType.Float
             .alinhamento = 1
             ' Unlike every other join in this catalogue, this one is INNER. Wherever this join
             ' text is used, it keeps only claims that have a matching row in v_sinistrosDivida.

@@ -1,5 +1,5 @@
 Namespace recursos
-Partial Class fmAgenda
+Partial Public Class fmAgenda
 
 #Region "Variaveis"
     Private _dsApoio As New dsApoio
@@ -40,8 +40,8 @@ Partial Class fmAgenda
             .sinonimo = ""
             .nome = ""
             .formato = ""
-            .tipo = Apoio.tipos.Varchar
-            .alinhamento = Apoio.alinhamentoVisual.Esquerda
+            .tipo = SqlDbType.VarChar
+            .alinhamento = HorizontalAlignment.Left
             .inicio = False
             .soma = False
             .tamanho = 150
@@ -95,8 +95,8 @@ Partial Class fmAgenda
             .campoSQL = "resultado"
             .campoSQLCompleto = "filtros.resultado"
             .nome = "Registos que retorna"
-            .tipo = Apoio.tipos.Numerico
-            .alinhamento = Apoio.alinhamentoVisual.Direita
+            .tipo = SqlDbType.Float
+            .alinhamento = HorizontalAlignment.Right
             .tamanho = 120
         End With
         Me._dsApoio.Biblioteca.AddBibliotecaRow(_linhaBiblioteca)

@@ -89,7 +89,7 @@ Namespace recursos
         '******/
         Public Function mExisteFicheiro() As Boolean
             ' Checks the current text, which may have been typed rather than picked.
-            Return seguros.ExisteFicheiro(txFicheiro.Text)
+            Return Funcoes.ExisteFicheiro(txFicheiro.Text)
         End Function
 
         '/*****
