@@ -42,9 +42,10 @@ case "${1:-}" in
         mariadb_up
         sqlserver_up
         cd tests/bin/Debug/net48
+        # The runner sits beside the program, whose Application.StartupPath holds script/ and relatorios/.
+        cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.* .
         rc=0
-        xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-            Tests.dll -parallel none -noshadow -xml resultado.xml || rc=$?
+        xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml resultado.xml || rc=$?
         python3 -c "import xml.etree.ElementTree as E;a=E.parse('resultado.xml').getroot().find('assembly');print('%s passed, %d failed'%(a.get('passed'),int(a.get('failed'))+int(a.get('errors'))))"
         exit $rc
         ;;

@@ -10,11 +10,17 @@ Public Module Bd
                ";Initial Catalog=" & baseDados & ";Data Source=(LOCAL)"
     End Function
 
+    ' Consultar and Ligacao report their progress to the main window's status bar; without the
+    ' main window they get a status bar of their own.
+    Public Sub BarraDeEstado()
+        Dim barra As New System.Windows.Forms.StatusBar
+        Dim painel As New System.Windows.Forms.StatusBarPanel
+        barra.Panels.Add(painel)
+        seguros.Funcoes._neNotificarEstado = New seguros.recursos.notificarEstado(painel)
+    End Sub
+
     Public Function Ligacao(ByVal baseDados As String) As seguros.BD.Ligacao
-        ' Consultar and Ligacao report their progress to the status bar, as in the program.
-        If seguros.Funcoes._neNotificarEstado Is Nothing Then
-            seguros.Funcoes._neNotificarEstado = New seguros.recursos.notificarEstado(New System.Windows.Forms.StatusBarPanel)
-        End If
+        BarraDeEstado()
         Dim lg As New seguros.BD.Ligacao
         lg.ligacaoString = Texto(baseDados)
         Return lg

@@ -1,0 +1,39 @@
+-- sinistrosIncluirPrestacao: puts one claim receipt into an existing statement of account (Lista.vb
+-- miPrestAntiga_Click, "incluir numa prestação antiga", administrator only; ExecuteNonQuery).
+-- Changes nothing, and so reports 0 rows ("não foram actualizados": returned or missing), when the
+-- statement (agent, company, @PIDPrestacao, @PDirectos) does not exist, the claim receipt does not exist
+-- or is of the other kind (directo), was returned to the company, or is already in a statement.
+-- Otherwise the claim receipt is archived, leaves the next-statement list and gets its link row.
+CREATE PROCEDURE sinistrosIncluirPrestacao
+    @PIDSinistro nvarchar(30),
+    @PIDCompanhia nvarchar(20),
+    @PIDAgente nvarchar(20),
+    @PIDApolice nvarchar(30),
+    @PIDRamo nvarchar(20),
+    @PIDPrestacao bigint,
+    @PDirectos bit
+AS
+BEGIN
+    IF EXISTS (SELECT IDPrestacao FROM prestacao WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia
+               AND IDPrestacao = @PIDPrestacao AND directos = @PDirectos)
+    BEGIN
+        IF NOT EXISTS (SELECT IDSinistro FROM sinistrosDevolucoes WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia AND IDRamo = @PIDRamo
+                       AND IDApolice = @PIDApolice AND IDSinistro = @PIDSinistro)
+        BEGIN
+            IF NOT EXISTS (SELECT IDSinistro FROM sinistrosPrestacao WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia AND IDRamo = @PIDRamo
+                           AND IDApolice = @PIDApolice AND IDSinistro = @PIDSinistro)
+            BEGIN
+                IF EXISTS (SELECT IDSinistro FROM sinistros WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia AND IDRamo = @PIDRamo
+                               AND IDApolice = @PIDApolice AND IDSinistro = @PIDSinistro
+                               AND ISNULL(directo, 0) = @PDirectos)
+                BEGIN
+                    UPDATE sinistros SET arquivado = 1, prestacao = 0
+                    WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia AND IDRamo = @PIDRamo
+                          AND IDApolice = @PIDApolice AND IDSinistro = @PIDSinistro
+                    INSERT INTO sinistrosPrestacao (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro, IDPrestacao, directos)
+                    VALUES (@PIDAgente, @PIDCompanhia, @PIDRamo, @PIDApolice, @PIDSinistro, @PIDPrestacao, @PDirectos)
+                END
+            END
+        END
+    END
+END

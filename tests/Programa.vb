@@ -1,0 +1,109 @@
+Imports System.Windows.Forms
+
+' The program as its user runs it: the server wizard, and a session signed in on a database that
+' the wizard created.
+Public Module Programa
+
+    Public Const BaseDemo As String = "QuaritixSeguros"
+    Private _demoCriada As Boolean
+
+    ' Runs the server wizard: escolher sets the panels' choices, then "Seguinte" is pressed until it
+    ' reads "Finalizar" and once more. Message boxes are answered with resposta and their texts kept.
+    Public Function Assistente(ByVal escolher As Action(Of seguros.Apoio.servidor), _
+                               Optional ByVal resposta As DialogResult = DialogResult.Yes) As List(Of String)
+        Dim avisos As New List(Of String)
+        Ui.Correr(Sub()
+                      Ui.Vigiar(Sub(f)
+                                    If Ui.EMensagem(f) Then
+                                        avisos.Add(Ui.Mensagem(f))
+                                        Ui.Responder(f, If(f.Controls.OfType(Of Button).Count > 1, resposta, DialogResult.OK))
+                                    ElseIf f.GetType.Name = "Erro" Then
+                                        avisos.Add("Erro: " & String.Join(" | ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                        f.Close()
+                                    End If
+                                End Sub)
+                      Bd.BarraDeEstado()
+                      Dim s As New seguros.Apoio.servidor
+                      s.Show()
+                      escolher(s)
+                      For passo As Integer = 1 To 12
+                          If s.IsDisposed OrElse Not s.Visible Then Exit For
+                          Dim fim As Boolean = s.btSeguinte.Text = "Finalizar"
+                          s.btSeguinte.PerformClick()
+                          Application.DoEvents()
+                          If fim Then Exit For
+                      Next
+                      If Not s.IsDisposed Then s.Close()
+                  End Sub, 300)
+        Return avisos
+    End Function
+
+    ' The quick demonstration database, created once per test run through the wizard.
+    Public Function CriarDemo() As List(Of String)
+        Try
+            Bd.Executar("master", "DROP DATABASE [" & BaseDemo & "]")
+        Catch ex As SqlClient.SqlException
+        End Try
+        Dim avisos As List(Of String) = Assistente(Sub(s) s.rbDemoRapido.Checked = True)
+        _demoCriada = avisos.Any(Function(a) a.StartsWith("As definições do servidor foram actualizadas"))
+        Return avisos
+    End Function
+
+    ' Points the program's settings at the database, as the wizard leaves them.
+    Public Sub Configurar(ByVal baseDados As String)
+        If Not _demoCriada AndAlso baseDados = BaseDemo Then CriarDemo()
+        Registo.Escrever("ServidorBD", "(LOCAL)")
+        Registo.Escrever("BaseDadosBD", baseDados)
+        Registo.Escrever("UtilizadorBD", "SA")
+        Registo.Escrever("PasswordBD", seguros.Funcoes.encriptar(Bd.PasswordSA))
+        Registo.Escrever("MostrarDicas", "0")
+    End Sub
+
+    ' Starts the program as Sub Main does, signs in with the agent, collaborator and password
+    ' given, runs cenario and closes the program. Errors the program shows are kept in erros;
+    ' message boxes are answered with resposta.
+    Public Sub Sessao(ByVal cenario As Action(Of seguros.Principal), ByVal erros As List(Of String), _
+                      Optional ByVal agente As String = "SF", Optional ByVal colaborador As String = "ADM", _
+                      Optional ByVal password As String = "", Optional ByVal resposta As DialogResult = DialogResult.OK)
+        Configurar(BaseDemo)
+        Ui.Correr(Sub()
+                      Ui.Vigiar(Sub(f)
+                                    If Ui.EMensagem(f) Then
+                                        erros.Add(Ui.Mensagem(f))
+                                        Ui.Responder(f, resposta)
+                                    ElseIf f.GetType.Name = "Erro" Then
+                                        erros.Add("Erro: " & String.Join(" | ", Textos(f)))
+                                        f.Close()
+                                    End If
+                                End Sub)
+                      Dim p As New seguros.Principal
+                      p.Show()
+                      Application.DoEvents()
+                      Escolher(p.ltAgente, agente)
+                      Escolher(p.ltColaborador, colaborador)
+                      p.txPass.Text = password
+                      p.btConfirmar.PerformClick()
+                      Application.DoEvents()
+                      cenario(p)
+                      p.Close()
+                  End Sub, 300)
+    End Sub
+
+    ' Selects the list entry whose value is valor.
+    Public Sub Escolher(ByVal lista As ListBox, ByVal valor As String)
+        For i As Integer = 0 To lista.Items.Count - 1
+            If CStr(CType(lista.Items(i), seguros.Quaritix.ListaElemento).pValor1) = valor Then lista.SelectedIndex = i
+        Next
+    End Sub
+
+    ' Every text shown in a form and its children.
+    Public Function Textos(ByVal c As Control) As List(Of String)
+        Dim l As New List(Of String)
+        For Each filho As Control In c.Controls
+            If filho.Text <> "" Then l.Add(filho.Text)
+            l.AddRange(Textos(filho))
+        Next
+        Return l
+    End Function
+
+End Module
