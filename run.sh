@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Builds the program with its stand-ins and starts what it needs on this machine (MariaDB and the
 # SQL Server stand-in of stubs/SqlServer), then:
-#   bash run.sh test    runs the tests (xunit under Mono and Xvfb) and prints "N passed, N failed"
+#   bash run.sh test    runs the tests (xunit under Mono and Xvfb) and prints "N passed, N failed";
+#                       arguments after "test" go to the xunit runner (e.g. -class seguros.Tests.BaseDados)
 #   bash run.sh start   starts the program (under Xvfb when there is no display)
 # Setting: SA_PASSWORD, the password the "sa" login gets when it is first created (default: the one
 # the server wizard offers for a quick demonstration database).
@@ -42,10 +43,12 @@ case "${1:-}" in
         mariadb_up
         sqlserver_up
         cd tests/bin/Debug/net48
+        # The tests keep the program's settings in a registry of their own, not the machine's.
+        export MONO_REGISTRY_PATH="${MONO_REGISTRY_PATH:-$PWD/registo}"
         # The runner sits beside the program, whose Application.StartupPath holds script/ and relatorios/.
         cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.* .
         rc=0
-        xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml resultado.xml || rc=$?
+        xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml resultado.xml "${@:2}" || rc=$?
         python3 -c "import xml.etree.ElementTree as E;a=E.parse('resultado.xml').getroot().find('assembly');print('%s passed, %d failed'%(a.get('passed'),int(a.get('failed'))+int(a.get('errors'))))"
         exit $rc
         ;;

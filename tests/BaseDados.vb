@@ -6,13 +6,14 @@ Public Class BaseDados
 
     <Fact>
     Public Sub AssistenteCriaBaseDeDemonstracao()
-        Dim avisos As List(Of String) = Programa.CriarDemo()
+        Programa.Apagar(Programa.BaseDemo)
+        Dim avisos As List(Of String) = Programa.Assistente(Sub(s) s.rbDemoRapido.Checked = True)
         Assert.Contains(avisos, Function(a) a.StartsWith("As definições do servidor foram actualizadas"))
         Assert.DoesNotContain(avisos, Function(a) a.StartsWith("Erro"))
         Dim rg As New seguros.recursos.RegistryLocal
         rg.mAbrirChave(False)
         Assert.Equal(Programa.BaseDemo, rg.mLerValor("BaseDadosBD"))
-        Assert.Equal("(LOCAL)", rg.mLerValor("ServidorBD"))
+        Assert.Equal("SA", rg.mLerValor("UtilizadorBD"))
         Assert.Equal(Bd.PasswordSA, seguros.Funcoes.desencriptar(rg.mLerValor("PasswordBD")))
         Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM entidades")) > 0)
         Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM filtros WHERE sistema = 1 AND inicial = 1")) > 0)
@@ -21,21 +22,8 @@ Public Class BaseDados
     <Fact>
     Public Sub AssistenteCriaBaseVaziaComOsIntervenientesDados()
         Const nome As String = "testes_vazia"
-        Try
-            Bd.Executar("master", "DROP DATABASE [" & nome & "]")
-        Catch ex As SqlClient.SqlException
-        End Try
-        Dim avisos As List(Of String) = Programa.Assistente(
+        Dim avisos As List(Of String) = Programa.Criar(nome, False,
             Sub(s)
-                s.rbEntrar.Checked = True
-                s.btSeguinte.PerformClick()     ' Criar/apagar uma base de dados
-                s.rbCriarBD.Checked = True
-                s.btSeguinte.PerformClick()     ' vazia
-                s.rbBdVazia.Checked = True
-                s.btSeguinte.PerformClick()     ' autenticação
-                s.txBaseDados.Text = nome
-                s.txPassword.Text = Bd.PasswordSA
-                s.btSeguinte.PerformClick()     ' intervenientes
                 s.txIDAgente.Text = "AG"
                 s.txNomeAgente.Text = "Agência O'Neil"
                 s.txIDColaborador.Text = "CHEFE"

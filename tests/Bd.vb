@@ -4,10 +4,12 @@ Imports System.Data.SqlClient
 Public Module Bd
 
     Public ReadOnly PasswordSA As String = If(Environment.GetEnvironmentVariable("SA_PASSWORD"), "quaritix")
+    ' The server as the program names it: the stand-in on this machine.
+    Public ReadOnly Servidor As String = If(Environment.GetEnvironmentVariable("SERVIDOR_BD"), "(LOCAL)")
 
     Public Function Texto(ByVal baseDados As String) As String
         Return "Persist Security Info=False;User ID=sa;Password=" & PasswordSA & _
-               ";Initial Catalog=" & baseDados & ";Data Source=(LOCAL)"
+               ";Initial Catalog=" & baseDados & ";Data Source=" & Servidor
     End Function
 
     ' Consultar and Ligacao report their progress to the main window's status bar; without the

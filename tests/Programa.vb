@@ -4,8 +4,11 @@ Imports System.Windows.Forms
 ' the wizard created.
 Public Module Programa
 
+    ' The wizard's quick demonstration database, and the demonstration database the job tests run
+    ' on (the setting BD_TESTES names it), created once per run through the wizard's detailed path.
     Public Const BaseDemo As String = "QuaritixSeguros"
-    Private _demoCriada As Boolean
+    Public ReadOnly BaseTestes As String = If(Environment.GetEnvironmentVariable("BD_TESTES"), "testes_demo")
+    Private _testesCriada As Boolean
 
     ' Runs the server wizard: escolher sets the panels' choices, then "Seguinte" is pressed until it
     ' reads "Finalizar" and once more. Message boxes are answered with resposta and their texts kept.
@@ -38,21 +41,43 @@ Public Module Programa
         Return avisos
     End Function
 
-    ' The quick demonstration database, created once per test run through the wizard.
-    Public Function CriarDemo() As List(Of String)
+    Public Sub Apagar(ByVal baseDados As String)
         Try
-            Bd.Executar("master", "DROP DATABASE [" & BaseDemo & "]")
+            Bd.Executar("master", "DROP DATABASE [" & baseDados & "]")
         Catch ex As SqlClient.SqlException
         End Try
-        Dim avisos As List(Of String) = Assistente(Sub(s) s.rbDemoRapido.Checked = True)
-        _demoCriada = avisos.Any(Function(a) a.StartsWith("As definições do servidor foram actualizadas"))
-        Return avisos
+    End Sub
+
+    ' Creates a database through the wizard's "Criar/apagar uma base de dados" path, empty or with
+    ' the demonstration rows, under the given name.
+    Public Function Criar(ByVal baseDados As String, ByVal demo As Boolean, Optional ByVal intervenientes As Action(Of seguros.Apoio.servidor) = Nothing) As List(Of String)
+        Apagar(baseDados)
+        Return Assistente(Sub(s)
+                              s.rbEntrar.Checked = True
+                              s.btSeguinte.PerformClick()
+                              s.rbCriarBD.Checked = True
+                              s.btSeguinte.PerformClick()
+                              s.rbBdVazia.Checked = Not demo
+                              s.rbBdDemo.Checked = demo
+                              s.btSeguinte.PerformClick()
+                              s.txServidor.Text = Bd.Servidor
+                              s.txBaseDados.Text = baseDados
+                              s.txUtilizador.Text = "SA"
+                              s.txPassword.Text = Bd.PasswordSA
+                              If intervenientes IsNot Nothing Then intervenientes(s)
+                          End Sub)
     End Function
+
+    ' A new demonstration database for the job tests (each class that changes data may ask again).
+    Public Sub NovaBaseTestes()
+        Criar(BaseTestes, True)
+        _testesCriada = True
+    End Sub
 
     ' Points the program's settings at the database, as the wizard leaves them.
     Public Sub Configurar(ByVal baseDados As String)
-        If Not _demoCriada AndAlso baseDados = BaseDemo Then CriarDemo()
-        Registo.Escrever("ServidorBD", "(LOCAL)")
+        If Not _testesCriada AndAlso baseDados = BaseTestes Then NovaBaseTestes()
+        Registo.Escrever("ServidorBD", Bd.Servidor)
         Registo.Escrever("BaseDadosBD", baseDados)
         Registo.Escrever("UtilizadorBD", "SA")
         Registo.Escrever("PasswordBD", seguros.Funcoes.encriptar(Bd.PasswordSA))
@@ -65,7 +90,7 @@ Public Module Programa
     Public Sub Sessao(ByVal cenario As Action(Of seguros.Principal), ByVal erros As List(Of String), _
                       Optional ByVal agente As String = "SF", Optional ByVal colaborador As String = "ADM", _
                       Optional ByVal password As String = "", Optional ByVal resposta As DialogResult = DialogResult.OK)
-        Configurar(BaseDemo)
+        Configurar(BaseTestes)
         Ui.Correr(Sub()
                       Ui.Vigiar(Sub(f)
                                     If Ui.EMensagem(f) Then
