@@ -126,6 +126,12 @@ Public Module Admin
             s.ErroSql(3201, "Cannot open backup device '" & ficheiro & "'. Operating system error 2(The system cannot find the file specified.).")
             Return False
         End If
+        ' Only a backup of this server (mariadb-dump's, which names itself in its first lines) is
+        ' restored; anything else leaves the database as it is.
+        If Not File.ReadLines(f).Take(2).Any(Function(l) l.StartsWith("-- MariaDB dump")) Then
+            s.ErroSql(3241, "The media family on device '" & ficheiro & "' is incorrectly formed. SQL Server cannot process this media family. RESTORE DATABASE is terminating abnormally.")
+            Return False
+        End If
         Executar(s.Ligacao, "DROP DATABASE IF EXISTS " & Id(bd))
         Executar(s.Ligacao, "CREATE DATABASE " & Id(bd) & " CHARACTER SET utf8mb4")
         Dim erro As String = Ferramenta("mariadb", "--protocol=TCP -h " & MariaDBServidor & " -P " & MariaDBPorta & " -u """ & s.Utilizador & """ " & Id(bd).Replace("`", """"), s.Password, f, Nothing)
