@@ -1,0 +1,311 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Xunit
+
+' J61, J69-J76: the general options, the workspace (Novo, windows, toolbar, tips), help, links
+' and About, and a card's last user.
+Public Class OpcoesAjuda
+
+    ' A button of the main toolbar pressed, as the toolbar reports it.
+    Private Shared Sub Premir(ByVal p As seguros.Principal, ByVal botao As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(p.tbFerramentas, {New ToolBarButtonClickEventArgs(botao)})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub J69_NovoAbreUmaFichaEmBrancoDeCadaTipoEORecorda()
+        Dim erros As New List(Of String)
+        Dim abertas As New List(Of String)
+        Dim repetida As String = Nothing, dica As String = Nothing
+        Programa.Sessao(Sub(p)
+                            ' Before any choice the button opens a new insured party.
+                            Premir(p, p.tbNovos)
+                            abertas.Add(p.ActiveMdiChild.Text)
+                            p.ActiveMdiChild.Close()
+                            For Each mi As MenuItem In {p.miNovoSegurado, p.miNovoSinistrado, p.miNovoProposta, p.miNovoApolice, p.miNovoPremio, _
+                                                        p.miNovoEstorno, p.miNovoSinistro, p.miNovoCobPremio, p.miNovoCobEstorno, p.miNovoCobSinistro, _
+                                                        p.miNovoParticipacao, p.miNovoCaixa, p.miNovoDevolucao, p.miNovoPrestacaoContas, p.miNovoReciboCompanhia}
+                                mi.PerformClick()
+                                Application.DoEvents()
+                                Dim f As seguros.Quaritix.QuaritixForm = CType(p.ActiveMdiChild, seguros.Quaritix.QuaritixForm)
+                                abertas.Add(f.Text)
+                                Assert.Equal(seguros.ModoEdicao.Adicionar, f.pModo)
+                                f.Close()
+                            Next
+                            Premir(p, p.tbNovos)
+                            repetida = p.ActiveMdiChild.Text
+                            dica = p.tbNovos.ToolTipText & ":" & p.tbNovos.ImageIndex
+                        End Sub, erros)
+        Assert.Empty(erros)
+        Assert.Equal({"Ficha de tomador/segurado", "Ficha de tomador/segurado", "Ficha de sinistrados", "Ficha de proposta", "Ficha de apólice", "Ficha de prémio", _
+                      "Ficha de estorno", "Ficha de sinistro", "Cobrança de Prémio", "Cobrança de Estorno", "Cobrança de Sinistro", _
+                      "Ficha de participação", "Ficha de caixa", "Rescisão de Apólice", "Ficha de prestação", "Ficha de recibos para companhia"}, abertas)
+        Assert.Equal("Ficha de recibos para companhia", repetida)
+        Assert.Equal("Novo recibo para companhia:26", dica)
+    End Sub
+
+    Private Shared ReadOnly Opcoes As String() = {"TempoFiltros", "AgendaInicial", "MostrarFiltros", "MostrarDicas", "NovasJanelas", "BarraFerramentas"}
+
+    Private Shared Function Ler(ByVal nome As String) As String
+        Dim rg As New seguros.recursos.RegistryLocal
+        rg.mAbrirChave(False)
+        Return CStr(rg.mLerValor(nome))
+    End Function
+
+    ' The options are written to the registry; the interval and new windows apply at once, the
+    ' toolbar and filters panel at the next sign-in, and the dialog shows them when opened again.
+    <Fact>
+    Public Sub J61_OpcoesGeraisGravadasEAplicadas()
+        Dim erros As New List(Of String)
+        Dim vistas As New List(Of String)
+        Dim listas As Integer, intervalo As Integer, barra As Boolean, filtros As Boolean
+        Registo.Apagar(Opcoes)
+        Try
+            Programa.Sessao(Sub(p)
+                                Dim vez As Integer = 0
+                                Ui.Vigiar(Sub(f)
+                                              Dim c As seguros.Apoio.fmConfiguracoes = TryCast(f, seguros.Apoio.fmConfiguracoes)
+                                              If c Is Nothing OrElse Not c.Visible OrElse c.Tag IsNot Nothing Then Exit Sub
+                                              c.Tag = "visto"
+                                              vez += 1
+                                              vistas.Add(c.ndIntervalo.Value & c.chAgenda.Checked & c.chFiltros.Checked & c.chDicas.Checked & c.chNovaJanela.Checked & c.chBarraFerramentas.Checked)
+                                              If vez = 1 Then
+                                                  c.ndIntervalo.Value = 45
+                                                  c.chAgenda.Checked = False
+                                                  c.chFiltros.Checked = False
+                                                  c.chDicas.Checked = True
+                                                  c.chNovaJanela.Checked = True
+                                                  c.chBarraFerramentas.Checked = False
+                                                  c.btConfirmar.PerformClick()
+                                              Else
+                                                  c.Close()
+                                              End If
+                                          End Sub)
+                                p.MenuConfigGerais.PerformClick()
+                                intervalo = seguros.Funcoes._afAgendaFiltros.pTimer.Interval
+                                p.menuEntidades.PerformClick()
+                                p.menuEntidades.PerformClick()
+                                Application.DoEvents()
+                                listas = p.MdiChildren.Length
+                                p.MenuConfigGerais.PerformClick()
+
+                                p.menuIniciarSessao.PerformClick()
+                                Application.DoEvents()
+                                p.btConfirmar.PerformClick()
+                                Application.DoEvents()
+                                barra = p.tbFerramentas.Visible
+                                filtros = p.miFiltros.Checked
+                            End Sub, erros)
+            Assert.Empty(erros)
+            Assert.Equal({"30TrueTrueFalseFalseTrue", "45FalseFalseTrueTrueFalse"}, vistas)
+            Assert.Equal({"45", "0", "0", "1", "1", "0"}, Opcoes.Select(AddressOf Ler))
+            Assert.Equal(45 * 60000, intervalo)
+            Assert.Equal(2, listas)
+            Assert.False(barra)
+            Assert.False(filtros)
+        Finally
+            Registo.Apagar(Opcoes)
+        End Try
+    End Sub
+
+    ' Tile, cascade and close all on the list windows; the toolbar shown and hidden.
+    <Fact>
+    Public Sub J70_J71_JanelasAlinhadasFechadasEBarra()
+        Dim erros As New List(Of String)
+        Dim posicoes As New List(Of String)
+        Dim restantes As Integer, barra As New List(Of Boolean)
+        Programa.Sessao(Sub(p)
+                            p.menuEntidades.PerformClick()
+                            p.menuApolicesFicha.PerformClick()
+                            Application.DoEvents()
+                            For Each mi As MenuItem In {p.MenuAlinhaV, p.MenuAlinhaH, p.MenuAlinhaC}
+                                mi.PerformClick()
+                                Application.DoEvents()
+                                Dim a As Form = p.MdiChildren(0), b As Form = p.MdiChildren(1)
+                                posicoes.Add(If(a.Top = b.Top, "lado a lado", If(a.Left = b.Left, "um sobre o outro", "em cascata")))
+                            Next
+                            p.MenuFecharTudo.PerformClick()
+                            Application.DoEvents()
+                            restantes = p.MdiChildren.Length
+                            For i As Integer = 1 To 2
+                                p.miBarra.PerformClick()
+                                barra.Add(p.tbFerramentas.Visible And p.miBarra.Checked)
+                            Next
+                        End Sub, erros)
+        Assert.Empty(erros)
+        Assert.Equal({"lado a lado", "um sobre o outro", "em cascata"}, posicoes)
+        Assert.Equal(0, restantes)
+        Assert.Equal({False, True}, barra)
+    End Sub
+
+    ' A click on a control, as the control reports it (About's links report LinkClicked; the
+    ' main window's link and pictures, Click).
+    Private Shared Sub Clicar(ByVal c As Control)
+        If TypeOf c Is LinkLabel AndAlso TypeOf c.FindForm Is seguros.Apoio.Sobre Then
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(c, {New LinkLabelLinkClickedEventArgs(CType(c, LinkLabel).Links(0))})
+        Else
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ' The desktop's opener (xdg-open) replaced, first on PATH, by one that writes down what it is
+    ' given; returns the file it writes to.
+    Private Shared Function Abridor() As String
+        Dim pasta As String = IO.Path.Combine(IO.Path.GetTempPath, "abridor")
+        IO.Directory.CreateDirectory(pasta)
+        Dim registo As String = IO.Path.Combine(pasta, "aberto.txt")
+        IO.File.WriteAllText(IO.Path.Combine(pasta, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$*"" >> '" & registo & "'" & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(pasta, "xdg-open")).WaitForExit()
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(pasta) Then
+            Environment.SetEnvironmentVariable("PATH", pasta & ":" & Environment.GetEnvironmentVariable("PATH"))
+        End If
+        IO.File.Delete(registo)
+        Return registo
+    End Function
+
+    ' What the opener was given, once it has written n lines (or after 10 s); with n = 0, at once.
+    Private Shared Function Abertos(ByVal registo As String, ByVal n As Integer) As String()
+        For i As Integer = 1 To If(n = 0, 0, 100)
+            If IO.File.Exists(registo) AndAlso IO.File.ReadAllLines(registo).Length >= n Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return If(IO.File.Exists(registo), IO.File.ReadAllLines(registo), New String() {})
+    End Function
+
+    ' Mono 6.8 runs no opener for a web, mail or file target: its shell execute finds xdg-open on
+    ' PATH but then returns the failure of its first try (the target run as a program), so every
+    ' link ends in the program's own message box with the runtime's error, and the opener put
+    ' first on PATH is never called.
+    <Fact>
+    Public Sub J74_LigacoesAoFornecedor()
+        Dim registo As String = Abridor()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            For Each mi As MenuItem In {p.miQuaritix, p.miQuaritixSeguros, p.miActualizacoes, p.miActualizacoes2, p.miSugestoes, p.miSuporte, p.miMail}
+                                mi.PerformClick()
+                            Next
+                            Clicar(p.lkQuaritix)
+                            Clicar(p.pcLogo)
+                        End Sub, erros)
+        Assert.Equal(Enumerable.Repeat("Cannot find the specified file", 9), erros)
+        Assert.Empty(Abertos(registo, 0))
+    End Sub
+
+    ' Title, version, copyright and description from the assembly; its links go the same way.
+    <Fact>
+    Public Sub J75_Sobre()
+        Dim registo As String = Abridor()
+        Dim erros As New List(Of String)
+        Dim textos As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            Ui.Vigiar(Sub(f)
+                                          Dim s As seguros.Apoio.Sobre = TryCast(f, seguros.Apoio.Sobre)
+                                          If s Is Nothing OrElse Not s.Visible OrElse s.Tag IsNot Nothing Then Exit Sub
+                                          s.Tag = "visto"
+                                          textos.AddRange({s.Text, s.lbNome.Text, s.lbVersao.Text, s.lbCopyRigth.Text, s.lbDescricao.Text})
+                                          For Each c As Control In {s.lkQuaritix, s.lkMail, s.lkTermos, s.pcQuaritix, s.pcIcon}
+                                              Clicar(c)
+                                          Next
+                                          s.Close()
+                                      End Sub)
+                            p.menuSobre.PerformClick()
+                        End Sub, erros)
+        Assert.Equal({"Sobre Seguros", "Seguros", "Versão " & GetType(seguros.Principal).Assembly.GetName.Version.ToString, _
+                      "Copyright © 2026", "Gestão de mediação de seguros"}, textos)
+        Assert.Equal(Enumerable.Repeat("Cannot find the specified file", 5), erros)
+        Assert.Empty(Abertos(registo, 0))
+    End Sub
+
+    ' Mono 6.8's Help.ShowHelp(control, file), the Tópicos menu, runs the program named by
+    ' MONO_HELP_VIEWER (chmsee when unset) with the help file, and shows the runtime's message when
+    ' it cannot; ShowHelp(control, file, Topic, page), every Ajuda button, is a stub that does
+    ' nothing.
+    <Fact>
+    Public Sub J73_AjudaEntregueAoLeitorDoMono()
+        Dim registo As String = Abridor()
+        Dim erros As New List(Of String)
+        Dim ficheiro As String = Application.StartupPath & "/Quaritix Seguros Profissional.chm"
+        Dim cenario = Sub(p As seguros.Principal)
+                          p.menuTopicos.PerformClick()
+                          seguros.ArmazemIDs.IDsEntidades.mFicha(Nothing, p, False)
+                          Application.DoEvents()
+                          CType(p.ActiveMdiChild, seguros.fichas.FichaEntidade).btAjuda.PerformClick()
+                      End Sub
+        Programa.Sessao(cenario, erros)
+        Assert.Equal(1, erros.Count)
+        Assert.Contains("have chmsee installed or haven't set MONO_HELP_VIEWER", erros(0))
+        Assert.Contains("CommandLine='""" & ficheiro & """'", erros(0))
+
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", IO.Path.Combine(IO.Path.GetDirectoryName(registo), "xdg-open"))
+        Try
+            erros.Clear()
+            Programa.Sessao(cenario, erros)
+        Finally
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        End Try
+        Assert.Empty(erros)
+        Assert.Equal({ficheiro}, Abertos(registo, 1))
+    End Sub
+
+    ' The tips window: a tip at once and another on each tick of its 15 s clock, the hints the
+    ' windows give, its place and size saved on closing and its place taken again on opening.
+    <Fact>
+    Public Sub J72_DicasRodamRecebemDicasDasJanelasEGuardamOLugar()
+        Registo.Apagar("DicasX", "DicasY", "DicasW", "DicasH")
+        Dim erros As New List(Of String)
+        Dim vistos As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            p.miDicas.PerformClick()
+                            Dim d As seguros.Apoio.Dicas = seguros.Funcoes._fmDicas
+                            Dim relogio As Timer = CType(GetType(seguros.Apoio.Dicas).GetField("_tmRelogio", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), Timer)
+                            Dim dicas As String() = CType(GetType(seguros.Apoio.Dicas).GetField("_stDicas", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d), String())
+                            vistos.Add(CStr(d.Location.Y = 120))
+                            vistos.Add(CStr(dicas.Contains(d.txTexto.Text) AndAlso Not d.txTexto.Font.Bold AndAlso relogio.Enabled AndAlso relogio.Interval = 15000))
+                            p.miNovoApolice.PerformClick()
+                            Application.DoEvents()
+                            vistos.Add(d.txTexto.Text.Split(CChar(vbCr))(0) & ":" & d.txTexto.Font.Bold)
+                            GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(relogio, {EventArgs.Empty})
+                            vistos.Add(CStr(dicas.Contains(d.txTexto.Text) AndAlso Not d.txTexto.Font.Bold))
+
+                            ' (Mono scales a form's width by its font when it is shown, so the size
+                            ' read back grows; the position and the saved values are what is kept.)
+                            d.Location = New Point(210, 160)
+                            d.Size = New Size(330, 220)
+                            Premir(p, p.tbDicas)
+                            vistos.Add(CStr(seguros.Funcoes._fmDicas Is Nothing AndAlso Not p.miDicas.Checked AndAlso Not p.tbDicas.Pushed))
+                            vistos.Add(String.Join(",", {"DicasX", "DicasY", "DicasW", "DicasH"}.Select(AddressOf Ler)))
+                            p.miDicas.PerformClick()
+                            d = seguros.Funcoes._fmDicas
+                            vistos.Add(d.Location.ToString & d.Height & p.miDicas.Checked & p.tbDicas.Pushed)
+                            d.Close()
+                        End Sub, erros)
+        Assert.Empty(erros)
+        Assert.Equal({"True", "True", "Ao digitar um código existente, será redireccionado para esse registo.:True", "True", "True", _
+                      "210,160,330,220", New Point(210, 160).ToString & "220TrueTrue"}, vistos)
+    End Sub
+
+    ' "Último Utilizador" on a card shows who changed the record and when, as the row holds them;
+    ' on a blank card, nobody and now.
+    <Fact>
+    Public Sub J76_UltimoUtilizadorDaFicha()
+        Dim quando As New Date(2025, 3, 4, 5, 6, 7)
+        Bd.Executar(Programa.BaseTestes, "UPDATE entidades SET utilizador = N'Marta Gomes', dtAlteracao = '2025-03-04 05:06:07' WHERE IDAgente = 'SF' AND IDEntidade = '2'")
+        Dim erros As New List(Of String)
+        Dim antes As Date
+        Programa.Sessao(Sub(p)
+                            seguros.ArmazemIDs.IDsEntidades.mFicha(New seguros.ArmazemIDs.IDsEntidades("SF", "2"), p, False)
+                            Application.DoEvents()
+                            Dim ficha As seguros.fichas.FichaEntidade = CType(p.ActiveMdiChild, seguros.fichas.FichaEntidade)
+                            ficha.MenuItem1.PerformClick()
+                            antes = Now.AddSeconds(-1)
+                            ficha.btNovo.PerformClick()
+                            ficha.MenuItem1.PerformClick()
+                        End Sub, erros)
+        Assert.Equal("Último utilizador a editar este registo:" & vbNewLine & "Utilizador: Marta Gomes" & vbNewLine & "Data: " & quando, erros(0))
+        Assert.StartsWith("Último utilizador a editar este registo:" & vbNewLine & "Utilizador: " & vbNewLine & "Data: ", erros(1))
+        Assert.InRange(CDate(erros(1).Substring(erros(1).IndexOf("Data: ") + 6)), antes, Now)
+    End Sub
+
+End Class
