@@ -38,8 +38,8 @@ sqlserver_up() {
 
 case "${1:-}" in
     test)
-        dotnet build stubs/SqlServer -nologo -v q
-        dotnet build tests -nologo -v q
+        dotnet build stubs/SqlServer -nologo -v q -clp:ErrorsOnly
+        dotnet build tests -nologo -v q -clp:ErrorsOnly
         mariadb_up
         sqlserver_up
         cd tests/bin/Debug/net48
@@ -53,8 +53,8 @@ case "${1:-}" in
         exit $rc
         ;;
     start)
-        dotnet build stubs/SqlServer -nologo -v q
-        dotnet build src -nologo -v q
+        dotnet build stubs/SqlServer -nologo -v q -clp:ErrorsOnly
+        dotnet build src -nologo -v q -clp:ErrorsOnly
         mariadb_up
         sqlserver_up
         if [ -z "${DISPLAY:-}" ]; then

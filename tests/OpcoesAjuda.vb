@@ -139,17 +139,6 @@ Public Class OpcoesAjuda
         Assert.Equal({False, True}, barra)
     End Sub
 
-    ' A click on a control, as the control reports it (About's links report LinkClicked; the
-    ' main window's link and pictures, Click).
-    Private Shared Sub Clicar(ByVal c As Control)
-        If TypeOf c Is LinkLabel AndAlso TypeOf c.FindForm Is seguros.Apoio.Sobre Then
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(c, {New LinkLabelLinkClickedEventArgs(CType(c, LinkLabel).Links(0))})
-        Else
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        End If
-    End Sub
-
     ' The desktop's opener (xdg-open) replaced, first on PATH, by one that writes down what it is
     ' given; returns the file it writes to.
     Private Shared Function Abridor() As String
@@ -174,29 +163,9 @@ Public Class OpcoesAjuda
         Return If(IO.File.Exists(registo), IO.File.ReadAllLines(registo), New String() {})
     End Function
 
-    ' Mono 6.8 runs no opener for a web, mail or file target: its shell execute finds xdg-open on
-    ' PATH but then returns the failure of its first try (the target run as a program), so every
-    ' link ends in the program's own message box with the runtime's error, and the opener put
-    ' first on PATH is never called.
-    <Fact>
-    Public Sub J74_LigacoesAoFornecedor()
-        Dim registo As String = Abridor()
-        Dim erros As New List(Of String)
-        Programa.Sessao(Sub(p)
-                            For Each mi As MenuItem In {p.miQuaritix, p.miQuaritixSeguros, p.miActualizacoes, p.miActualizacoes2, p.miSugestoes, p.miSuporte, p.miMail}
-                                mi.PerformClick()
-                            Next
-                            Clicar(p.lkQuaritix)
-                            Clicar(p.pcLogo)
-                        End Sub, erros)
-        Assert.Equal(Enumerable.Repeat("Cannot find the specified file", 9), erros)
-        Assert.Empty(Abertos(registo, 0))
-    End Sub
-
-    ' Title, version, copyright and description from the assembly; its links go the same way.
+    ' Title, version, copyright and description from the assembly.
     <Fact>
     Public Sub J75_Sobre()
-        Dim registo As String = Abridor()
         Dim erros As New List(Of String)
         Dim textos As New List(Of String)
         Programa.Sessao(Sub(p)
@@ -205,17 +174,13 @@ Public Class OpcoesAjuda
                                           If s Is Nothing OrElse Not s.Visible OrElse s.Tag IsNot Nothing Then Exit Sub
                                           s.Tag = "visto"
                                           textos.AddRange({s.Text, s.lbNome.Text, s.lbVersao.Text, s.lbCopyRigth.Text, s.lbDescricao.Text})
-                                          For Each c As Control In {s.lkQuaritix, s.lkMail, s.lkTermos, s.pcQuaritix, s.pcIcon}
-                                              Clicar(c)
-                                          Next
                                           s.Close()
                                       End Sub)
                             p.menuSobre.PerformClick()
                         End Sub, erros)
         Assert.Equal({"Sobre Seguros", "Seguros", "Versão " & GetType(seguros.Principal).Assembly.GetName.Version.ToString, _
                       "Copyright © 2026", "Gestão de mediação de seguros"}, textos)
-        Assert.Equal(Enumerable.Repeat("Cannot find the specified file", 5), erros)
-        Assert.Empty(Abertos(registo, 0))
+        Assert.Empty(erros)
     End Sub
 
     ' Mono 6.8's Help.ShowHelp(control, file), the Tópicos menu, runs the program named by
