@@ -258,6 +258,7 @@ Public Class Arranque
             If abertos.Length + erros.Count >= 2 Then Exit For
             Threading.Thread.Sleep(100)
         Next
+        IO.Directory.Delete(pasta, True)
 
         Assert.Equal(2, abertos.Length + erros.Count)
         Assert.All(erros, Sub(e) Assert.NotEmpty(e))

@@ -166,7 +166,7 @@ Public Class Utilizadores
 
                             p.miAuditoria.PerformClick()
                             Dim au As seguros.Lista = p.MdiChildren.OfType(Of seguros.Lista).Single(Function(l) l.pJanela = seguros.JanelasTipos.AuditoriaAccoes)
-                            visto.Add(au.lvLista.Items.Count)
+                            visto.Add(String.Join("|", au.lvLista.Items.Cast(Of ListViewItem).Select(Function(it) String.Join("|", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Select(Function(c) c.Text)))))
                             au.btApagar.PerformClick()
                             visto.Add(au.lvLista.Items.Count)
                             visto.Add(CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM accoes")))
@@ -174,7 +174,7 @@ Public Class Utilizadores
 
         Assert.Equal({"Irá apagar todos os registo de auditoria. Deseja continuar?"}, erros.ToArray)
         Dim seccao As String = seguros.Janelas.JanelasTiposDescricao(seguros.JanelasTipos.FichaGrupos)
-        Assert.Equal(New Object() {0, "1|" & seccao & "|AUD|Administrador", 1, 0, 0}, visto.ToArray)
+        Assert.Equal(New Object() {0, "1|" & seccao & "|AUD|Administrador", "Adicionar|" & seccao & "|AUD|Administrador", 0, 0}, visto.ToArray)
     End Sub
 
     ' The collaborator's name, password, active flag and first group as stored ("||" when he
