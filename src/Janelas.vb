@@ -121,12 +121,14 @@ Public Class Janelas
         If Not flJanela Is Nothing Then
 
             ' Reached when a window was found but a filter id was given or a new window was asked
-            ' for. The window is kept and refiltered, and the window setup below is not repeated.
+            ' for. The window is kept, refiltered and returned, and the window setup below is not
+            ' repeated.
             With flJanela
                 .pFiltro.mLerFiltro(lgIDFiltroAux)
                 .pFiltro.mExecutarFiltro(blExecutarFiltroAux)
                 .BringToFront()
             End With
+            Return flJanela
 
         Else
 
