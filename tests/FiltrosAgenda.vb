@@ -75,13 +75,18 @@ Public Class FiltrosAgenda
         Return Nothing
     End Function
 
-    ' Selects the node as a right click does (so the menu shows its texts) and clicks the item.
-    Private Shared Sub Menu(ByVal p As seguros.Principal, ByVal nome As String, ByVal item As MenuItem)
+    ' Right-clicks the node (which selects it and names the menu's items for it) and clicks the
+    ' item; returns the text the item showed.
+    Private Shared Function Menu(ByVal p As seguros.Principal, ByVal nome As String, ByVal item As MenuItem) As String
         Dim n As NoFiltro = No(p, nome)
-        p.tvFiltros.SelectedNode = n
+        n.EnsureVisible()
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(p.tvFiltros, {New MouseEventArgs(MouseButtons.Right, 1, n.Bounds.X + 2, n.Bounds.Y + 2, 0)})
+        Dim texto As String = item.Text
         item.PerformClick()
         Application.DoEvents()
-    End Sub
+        Return texto
+    End Function
 
     ' The keys of the listed records (totals rows carry none).
     Private Shared Function Chaves(Of T)(ByVal lv As ListView, ByVal chave As Func(Of T, String)) As List(Of String)
@@ -259,6 +264,228 @@ Public Class FiltrosAgenda
         Assert.True(recolhido)
         Assert.Equal("300 False", larguraGuardada)
         Assert.Equal(300, largura)
+    End Sub
+
+    ' J51: "Definir como inicial" makes the filter the one the list opens with, and clears it on
+    ' the window's other filters; "Retirar como inicial" leaves the window without one.
+    <Fact>
+    Public Sub FiltroInicial()
+        Dim erros As New List(Of String)
+        Dim textos As New List(Of String), abreCom, abreSem As String, sistemaInicial, proprioInicial, retirado As Boolean
+        Programa.Sessao(Sub(p)
+                            GravarFiltroPremios(p, "Prémios baratos")
+                            textos.Add(Menu(p, "Prémios baratos", p.miInicial))
+                            proprioInicial = No(p, "Prémios baratos").pInicial
+                            sistemaInicial = No(p, "Prémios não arquivados").pInicial
+                            p.menuPremios.PerformClick()
+                            abreCom = Lista(p).lbTitulo.Text
+                            Lista(p).Close()
+                            textos.Add(Menu(p, "Prémios baratos", p.miInicial))
+                            retirado = No(p, "Prémios baratos").pInicial
+                            p.menuPremios.PerformClick()
+                            abreSem = Lista(p).lbTitulo.Text
+                        End Sub, erros)
+
+        Assert.Empty(erros)
+        Assert.Equal({"Definir como &inicial", "Retirar como &inicial"}, textos)
+        Assert.True(proprioInicial)
+        Assert.False(sistemaInicial)
+        Assert.Equal("Prémios baratos   2 registo(s)", abreCom)
+        Assert.False(retirado)
+        Assert.StartsWith("Registos dos últimos 20 dias", abreSem)
+    End Sub
+
+    ' J52, J53: "Incluir na agenda" and "Retirar da agenda" switch the schedule; Apagar asks first
+    ' (No keeps the filter) and warns when the filter is a system one.
+    <Fact>
+    Public Sub AgendarEApagarFiltro()
+        Dim erros As New List(Of String), avisos As New List(Of String), textos As New List(Of String)
+        Dim agendado, retirado As Boolean, ficouComNao, apagado, sistemaApagado As Boolean
+        Programa.Sessao(Sub(p)
+                            GravarFiltroPremios(p, "Prémios baratos")
+                            textos.Add(Menu(p, "Prémios baratos", p.miAgendar))
+                            agendado = No(p, "Prémios baratos").pAgendar
+                            textos.Add(Menu(p, "Prémios baratos", p.miAgendar))
+                            retirado = No(p, "Prémios baratos").pAgendar
+                            Menu(p, "Prémios baratos", p.miApagar)
+                            ficouComNao = No(p, "Prémios baratos") IsNot Nothing
+                        End Sub, avisos, resposta:=DialogResult.No)
+        Programa.Sessao(Sub(p)
+                            Menu(p, "Prémios baratos", p.miApagar)
+                            apagado = No(p, "Prémios baratos") Is Nothing
+                            Menu(p, "Prémios não arquivados", p.miApagar)
+                            sistemaApagado = No(p, "Prémios não arquivados") Is Nothing
+                        End Sub, erros, resposta:=DialogResult.Yes)
+
+        Assert.Equal({"Incluir na a&genda", "Retirar da a&genda"}, textos)
+        Assert.True(agendado)
+        Assert.False(retirado)
+        Assert.Equal({"Quer mesmo apagar o filtro ""Prémios baratos""?"}, avisos)
+        Assert.True(ficouComNao)
+        Assert.True(apagado)
+        Assert.True(sistemaApagado)
+        Assert.Equal({"Quer mesmo apagar o filtro ""Prémios baratos""?", _
+                      "Quer mesmo apagar o filtro ""Prémios não arquivados""? É um filtro de sistema"}, erros)
+    End Sub
+
+    ' The agenda window's rows: filter, section, records.
+    Private Shared Function Agenda(ByVal p As seguros.Principal) As fmAgenda
+        Return p.MdiChildren.OfType(Of fmAgenda).FirstOrDefault
+    End Function
+
+    Private Shared Function Linhas(ByVal a As fmAgenda) As List(Of String)
+        Return a.lvLista.Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" | ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))).ToList
+    End Function
+
+    Private Shared Sub Seleccionar(ByVal a As fmAgenda, ByVal nome As String)
+        a.lvLista.SelectedItems.Clear()
+        a.lvLista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = nome).Selected = True
+    End Sub
+
+    ' J54: the agenda lists the scheduled filters that have records, with their counts; Abrir
+    ' opens the filtered list, Actualizar counts again, "Retirar da agenda" and Apagar act on the
+    ' selected filter.
+    <Fact>
+    Public Sub AgendaDeFiltros()
+        Dim erros As New List(Of String)
+        Dim primeira, recontada, depoisDeRetirar, depoisDeApagar As List(Of String), aberto As String = ""
+        Dim retiradoDaAgenda, apagado As Boolean
+        Programa.Sessao(Sub(p)
+                            GravarFiltroPremios(p, "Prémios baratos")
+                            Menu(p, "Prémios baratos", p.miAgendar)
+                            Menu(p, "Sinistros para a próxima prestação de contas", p.miAgendar)
+                            p.miAgendaFiltros.PerformClick()
+                            Dim a As fmAgenda = Agenda(p)
+                            primeira = Linhas(a)
+                            Seleccionar(a, "Prémios baratos")
+                            a.btAbrir.PerformClick()
+                            aberto = Lista(p).lbTitulo.Text
+                            Menu(p, "Prémios para a próxima prestação de contas", p.miAgendar)
+                            a.btActualizar.PerformClick()
+                            recontada = Linhas(a)
+                            Seleccionar(a, "Prémios para a próxima prestação de contas")
+                            a.btAgenda.PerformClick()
+                            depoisDeRetirar = Linhas(a)
+                            Seleccionar(a, "Prémios baratos")
+                            a.btApagar.PerformClick()
+                            depoisDeApagar = Linhas(a)
+                            p.miActualizar.PerformClick()
+                            retiradoDaAgenda = Not No(p, "Prémios para a próxima prestação de contas").pAgendar
+                            apagado = No(p, "Prémios baratos") Is Nothing
+                        End Sub, erros, resposta:=DialogResult.Yes)
+
+        Assert.Equal({"Quer mesmo retirar da agenda 1 registos?", "Quer mesmo apagar 1 registos?"}, erros)
+        Assert.Equal({"Prémios baratos | Prémios | 2"}, primeira)
+        Assert.Equal("Prémios baratos   2 registo(s)", aberto)
+        Assert.Equal({"Prémios para a próxima prestação de contas | Prémios | 1", "Prémios baratos | Prémios | 2"}, recontada)
+        Assert.Equal({"Prémios baratos | Prémios | 2"}, depoisDeRetirar)
+        Assert.Empty(depoisDeApagar)
+        Assert.True(retiradoDaAgenda)
+        Assert.True(apagado)
+    End Sub
+
+    ' J55: at sign-in the agenda counts the scheduled filters on its own connection and shows the
+    ' notice; its tick boxes and the Agenda menu switch the check and the notices; the timer runs
+    ' every TempoFiltros minutes (at least 10) and AgendaInicial = 0 starts with it off.
+    <Fact>
+    Public Sub AvisoDaAgenda()
+        Dim erros As New List(Of String)
+        Dim avisoAoEntrar, agendaPelaFrase, avisoAposReligar, semAvisoNoTick, contouDepois As Boolean
+        Dim intervalo As Integer, relogio As Boolean, menus As String = "", contagemDesligada As Integer
+        Dim activaSemAgendaInicial, avisoSemAgendaInicial As Boolean
+        Dim tick As Reflection.MethodInfo = GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Try
+            Programa.Sessao(Sub(p)
+                                GravarFiltroPremios(p, "Prémios baratos")
+                                Menu(p, "Prémios baratos", p.miAgendar)
+                            End Sub, erros)
+            Registo.Escrever("TempoFiltros", "5")
+            Programa.Sessao(Sub(p)
+                                Dim ag As AgendaFiltros = seguros.Funcoes._afAgendaFiltros
+                                avisoAoEntrar = ag.pFormAviso IsNot Nothing AndAlso ag.pFormAviso.Visible
+                                intervalo = ag.pTimer.Interval
+                                relogio = ag.pTimer.Enabled
+                                Dim aviso As seguros.Apoio.AvisoAgenda = ag.pFormAviso
+                                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                    .Invoke(aviso.lkFrase, {New LinkLabelLinkClickedEventArgs(aviso.lkFrase.Links(0))})
+                                agendaPelaFrase = Agenda(p) IsNot Nothing
+                                aviso.chContinuarAvisado.Checked = False
+                                aviso.chAgendaActiva.Checked = False
+                                menus = p.miAgendaAvisado.Checked & " " & p.miAgendaActiva.Checked
+                                aviso.Close()
+                                ' Switched off, a tick counts nothing, even with one more scheduled filter.
+                                Menu(p, "Prémios para a próxima prestação de contas", p.miAgendar)
+                                tick.Invoke(ag.pTimer, {EventArgs.Empty})
+                                contagemDesligada = ag.pDtFiltros.Rows.Count
+                                ' Switched on from the menu, it counts again, and without notices.
+                                p.miAgendaActiva.PerformClick()
+                                tick.Invoke(ag.pTimer, {EventArgs.Empty})
+                                contouDepois = ag.pDtFiltros.Rows.Count = 2
+                                semAvisoNoTick = ag.pFormAviso Is Nothing
+                                p.miAgendaAvisado.PerformClick()
+                                tick.Invoke(ag.pTimer, {EventArgs.Empty})
+                                avisoAposReligar = ag.pFormAviso IsNot Nothing
+                            End Sub, erros)
+            Registo.Escrever("AgendaInicial", "0")
+            Programa.Sessao(Sub(p)
+                                activaSemAgendaInicial = p.miAgendaActiva.Checked
+                                avisoSemAgendaInicial = seguros.Funcoes._afAgendaFiltros.pFormAviso IsNot Nothing
+                            End Sub, erros)
+        Finally
+            Registo.Apagar("TempoFiltros", "AgendaInicial")
+        End Try
+
+        Assert.Empty(erros)
+        Assert.True(avisoAoEntrar)
+        Assert.Equal(10 * 60000, intervalo)
+        Assert.True(relogio)
+        Assert.True(agendaPelaFrase)
+        Assert.Equal("False False", menus)
+        Assert.Equal(1, contagemDesligada)
+        Assert.True(contouDepois)
+        Assert.True(semAvisoNoTick)
+        Assert.True(avisoAposReligar)
+        Assert.False(activaSemAgendaInicial)
+        Assert.False(avisoSemAgendaInicial)
+    End Sub
+
+    ' J55 rule: a scheduled filter that asks for a value ("?...") cannot be counted by the agenda,
+    ' which says so instead of opening.
+    <Fact>
+    Public Sub AgendaRecusaFiltroComParametro()
+        Dim erros As New List(Of String), aberta As Boolean
+        Programa.Sessao(Sub(p)
+                            Menu(p, "Tomadores/segurados - procurar pelo nome", p.miAgendar)
+                            p.miAgendaFiltros.PerformClick()
+                            aberta = Agenda(p) IsNot Nothing
+                        End Sub, erros)
+
+        Assert.False(aberta)
+        Assert.Equal({"Erro: Existe pelo menos um filtro com parâmetros | Os filtros para agenda não podem conter parâmetros | Ver detalhe | Fechar"}, erros)
+    End Sub
+
+    ' J56: "Restaurar filtros" puts back the system filters (a deleted one included) from
+    ' script/filtros.sql and keeps the user's own.
+    <Fact>
+    Public Sub RestaurarFiltros()
+        Dim erros As New List(Of String)
+        Dim apagado, restaurado, mantido As Boolean, sistema As Integer
+        Programa.Sessao(Sub(p)
+                            GravarFiltroPremios(p, "Prémios baratos")
+                            Menu(p, "Prémios não arquivados", p.miApagar)
+                            apagado = No(p, "Prémios não arquivados") Is Nothing
+                            p.miRestaurarFiltros.PerformClick()
+                            restaurado = No(p, "Prémios não arquivados") IsNot Nothing AndAlso No(p, "Prémios não arquivados").pInicial
+                            mantido = No(p, "Prémios baratos") IsNot Nothing
+                            sistema = p.tvFiltros.Nodes.Cast(Of TreeNode).Sum(Function(g) g.Nodes.Cast(Of NoFiltro).Count(Function(n) n.pSistema))
+                        End Sub, erros, resposta:=DialogResult.Yes)
+
+        Assert.Equal(2, erros.Count)
+        Assert.Equal("Os filtros criados pelo sistema irão ser restaurados. Quer mesmo continuar?", erros(1))
+        Assert.True(apagado)
+        Assert.True(restaurado)
+        Assert.True(mantido)
+        Assert.Equal(45, sistema)
     End Sub
 
 End Class

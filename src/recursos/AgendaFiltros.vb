@@ -354,9 +354,9 @@ Public Class AgendaFiltros
                 definirSemResultados()
                 Return (False)
             End If
-            ' A criterion with text '?' needs a value from the user, which a timed run cannot
-            ' supply.
-            Dim rws() As DataRow = FiltroBD.pDsApoio.Filtro.Select("texto='?'")
+            ' A criterion whose text starts with '?' needs a value from the user, which a timed
+            ' run cannot supply.
+            Dim rws() As DataRow = FiltroBD.pDsApoio.Filtro.Select("texto LIKE '?*'")
             If rws.Length > 0 Then
                 _stUltimoErroTipo = "Filtro"
                 _stUltimoErro = "Existe pelo menos um filtro com parâmetros"
