@@ -230,6 +230,9 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    ' Under Mono, showing a menu item shows all its sub-items too, so the ones the
+                    ' designer hides are hidden again; the branches below show those they need.
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
                     ' Entidades, Credores and Sinistrados share this relations menu. Certificates
                     ' and sinistrados are hidden for all three, and the branches below trim it
@@ -279,6 +282,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     .miContactos.Visible = False
@@ -314,6 +318,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     ' Participações hide every relation except the ones left visible here by
@@ -342,6 +347,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     .miContactos.Visible = False
