@@ -420,7 +420,9 @@ Namespace Quaritix
                             stLinhaAux = "" 'limpa a linha
                             .lbEstado.Text = "A guardar o registo " & CStr(lvItemAux.Index + 1) & " de " & CStr(Me.Items.Count)
                             For Each lviSubItemAux In lvItemAux.SubItems
-                                If stLinhaAux <> "" Then stLinhaAux += Application.CurrentCulture.TextInfo.ListSeparator
+                                ' By position, not by the text so far, so that empty leading cells
+                                ' keep their separators and the columns stay in line.
+                                If lvItemAux.SubItems.IndexOf(lviSubItemAux) > 0 Then stLinhaAux += Application.CurrentCulture.TextInfo.ListSeparator
                                 stLinhaAux += lviSubItemAux.Text
                             Next
 
