@@ -384,9 +384,9 @@ Public Class FiltrosAgenda
         Assert.True(apagado)
     End Sub
 
-    ' J55: at sign-in the agenda counts the scheduled filters on its own connection and shows the
-    ' notice; its tick boxes and the Agenda menu switch the check and the notices; the timer runs
-    ' every TempoFiltros minutes (at least 10) and AgendaInicial = 0 starts with it off.
+    ' J55: at sign-in the agenda counts the scheduled filters and shows the notice; its tick boxes
+    ' and the Agenda menu switch the check and the notices; the timer runs every TempoFiltros
+    ' minutes (at least 10), and AgendaInicial = 0 starts with the check off.
     <Fact>
     Public Sub AvisoDaAgenda()
         Dim erros As New List(Of String)

@@ -71,7 +71,7 @@ Public Class ListasFerramentas
 #End Region
 
     ' J40: company, ramo and policy reach the report chooser of the joint analysis as a selection
-    ' formula, with the fields it names and a description.
+    ' formula, with the fields it names.
     <Fact>
     Public Sub AnaliseConjuntaLevaSeleccaoAoRelatorio()
         Dim erros As New List(Of String), relatorios As New List(Of String)
