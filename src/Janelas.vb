@@ -121,12 +121,14 @@ Public Class Janelas
         If Not flJanela Is Nothing Then
 
             ' Reached when a window was found but a filter id was given or a new window was asked
-            ' for. The window is kept and refiltered, and the window setup below is not repeated.
+            ' for. The window is kept, refiltered and returned, and the window setup below is not
+            ' repeated.
             With flJanela
                 .pFiltro.mLerFiltro(lgIDFiltroAux)
                 .pFiltro.mExecutarFiltro(blExecutarFiltroAux)
                 .BringToFront()
             End With
+            Return flJanela
 
         Else
 
@@ -228,6 +230,9 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    ' Under Mono, showing a menu item shows all its sub-items too, so the ones the
+                    ' designer hides are hidden again; the branches below show those they need.
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
                     ' Entidades, Credores and Sinistrados share this relations menu. Certificates
                     ' and sinistrados are hidden for all three, and the branches below trim it
@@ -277,6 +282,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     .miContactos.Visible = False
@@ -312,6 +318,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     ' Participações hide every relation except the ones left visible here by
@@ -340,6 +347,7 @@ Public Class Janelas
 
                     .miSeparador.Visible = True
                     .miRelacoes.Visible = True
+                    .miCadastro.Visible = False : .miRelSeparador1.Visible = False : .miCobrancas.Visible = False
 
 
                     .miContactos.Visible = False
