@@ -295,7 +295,7 @@ Public Module Tds
                 If t.Tamanho = 4 Then w.Bytes(BitConverter.GetBytes(Convert.ToSingle(v, inv))) Else w.Bytes(BitConverter.GetBytes(Convert.ToDouble(v, inv)))
             Case &H6E
                 Dim n As Long = CLng(Math.Round(Convert.ToDecimal(v, inv) * 10000D))
-                If t.Tamanho = 4 Then w.I32(CInt(n)) Else w.I32(CInt(n >> 32)) : w.I32(CInt(n And &HFFFFFFFFL))
+                If t.Tamanho = 4 Then w.I32(CInt(n)) Else w.I32(CInt(n >> 32)) : w.I32(CInt(n << 32 >> 32))
             Case &H6F
                 Dim d As DateTime = Convert.ToDateTime(v, inv)
                 Dim dias As Integer = CInt((d.Date - Base1900).TotalDays)
