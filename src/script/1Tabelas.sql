@@ -620,6 +620,8 @@ CREATE TABLE modelosImportacao (
     CONSTRAINT PK_modelosImportacao PRIMARY KEY (IDModeloImportacao)
 )
 
+-- valor is the text a field takes whatever the file holds (the agent's code, a type...): the
+-- model's grid allows 50 characters and the import reads it as text.
 CREATE TABLE modelosImportacaoCampos (
     IDModeloImportacao bigint NOT NULL,
     campoSQL nvarchar(50) NOT NULL,
@@ -628,7 +630,7 @@ CREATE TABLE modelosImportacaoCampos (
     tamanho int NULL,
     casasDecimais int NULL,
     formatarTipo int NULL,
-    valor float NULL,
+    valor nvarchar(50) NULL,
     condicao nvarchar(100) NULL,
     procuraNoDono bit NULL DEFAULT (0),
     procuraComNome bit NULL DEFAULT (0),
