@@ -20,7 +20,7 @@ Public Class CaixaPrestacoes
                             Companhia(f.cbCompanhia, "HOR")
                             Assert.Equal("2", f.cbIDCaixa.Text)
                             f.txDescricao.Text = "Selos"
-                            f.txDebito.Text = "7,5"
+                            f.txDebito.Text = "7"
                             f.txCredito.Text = "0"
                             Dim doc As DataRow = Documentos(f.gdDocumentos).NewRow
                             doc("IDDocumento") = "D1"
@@ -30,7 +30,7 @@ Public Class CaixaPrestacoes
 
                             p.menuCaixa.PerformClick()
                             Dim l As seguros.Lista = Janela(Of seguros.Lista)(p)
-                            Seleccionar(l, "SF|HOR|2")
+                            Seleccionar(l.lvLista, "SF|HOR|2")
                             l.btPropriedades.PerformClick()
                             Assert.Equal("Selos", f.txDescricao.Text)
                             Assert.Equal(1, Documentos(f.gdDocumentos).Rows.Count)
@@ -57,7 +57,7 @@ Public Class CaixaPrestacoes
                                               Ficheiro(d, exportado)
                                           ElseIf TypeOf d Is seguros.Apoio.relatorios Then
                                               CType(d, seguros.Apoio.relatorios).btImprimir.PerformClick()
-                                          ElseIf d.Modal Then
+                                          ElseIf TypeOf d Is seguros.Apoio.mailMerge Then
                                               d.Close()
                                           End If
                                       End Sub)
@@ -71,7 +71,7 @@ Public Class CaixaPrestacoes
                             Assert.Equal(1, Linhas(f.lvLista))
                             f.rbCaixa.Checked = True
                             Assert.Equal(2, Linhas(f.lvLista))
-                            f.lvLista.Items(1).Selected = True
+                            Seleccionar(f.lvLista, "SF|HOR|1")
                             f.btPropriedades.PerformClick()
                             Dim c As seguros.fichas.Caixa = Janela(Of seguros.fichas.Caixa)(p)
                             Assert.Equal("Adiantamento de comissões", c.txDescricao.Text)
@@ -139,7 +139,7 @@ Public Class CaixaPrestacoes
                                       End Sub)
                             p.menuPrestacao.PerformClick()
                             Dim l As seguros.Lista = Janela(Of seguros.Lista)(p)
-                            Seleccionar(l, "SF|MUT|1|Normais")
+                            Seleccionar(l.lvLista, "SF|MUT|1|Normais")
                             l.btPropriedades.PerformClick()
                             Dim f As seguros.fichas.FichaPrestacao = Janela(Of seguros.fichas.FichaPrestacao)(p)
                             Assert.Equal({"1", "MUT"}, {f.cbIDPrestacao.Text, f.cbCompanhia.mValor1SeleccionadoStr})
@@ -192,16 +192,12 @@ Public Class CaixaPrestacoes
                                       End Sub)
                             p.menuPremios.PerformClick()
                             Dim l As seguros.Lista = Janela(Of seguros.Lista)(p)
-                            ' The list opens with the unarchived ones: on the filter's page, its condition goes.
-                            l.tbPrincipal.SelectedTab = l.tbFiltro
-                            For Each c As DataRow In l.pFiltro.pDsApoio.Tables("Filtro").Rows
-                                c("IDOperador") = 0
-                            Next
-                            l.btFiltrar.PerformClick()
-                            Seleccionar(l, "SF|MUT|VID|VI-5001|R-50001")
+                            ' The list opens with the unarchived ones.
+                            Todos(l)
+                            Seleccionar(l.lvLista, "SF|MUT|VID|VI-5001|R-50001")
                             l.miRetirarPrestAntiga.PerformClick()
                             arquivado = Bd.Escalar(Programa.BaseTestes, "SELECT arquivado FROM recibos WHERE IDRecibo = 'R-50001'")
-                            Seleccionar(l, "SF|MUT|VID|VI-5001|R-50001")
+                            Seleccionar(l.lvLista, "SF|MUT|VID|VI-5001|R-50001")
                             l.miIncluirPrestAntiga.PerformClick()
                         End Sub, erros, resposta:=DialogResult.Yes)
         Assert.Equal(2, erros.Count)
@@ -341,6 +337,7 @@ Public Class CaixaPrestacoes
                                                preencher(m)
                                                preencher = Nothing
                                                m.btConfirmar.PerformClick()
+                                               If m.Visible Then m.Close()
                                            End If
                                        End Sub)
         menu.PerformClick()
@@ -365,14 +362,262 @@ Public Class CaixaPrestacoes
         Return r
     End Function
 
+    ' J32 rules: a movement needs a company; an archived one can't be confirmed; when another
+    ' workstation took the proposed number the movement gets the next one, with a warning.
+    <Fact>
+    Public Sub CaixaRegras()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            p.miNovoCaixa.PerformClick()
+                            Dim f As seguros.fichas.Caixa = Janela(Of seguros.fichas.Caixa)(p)
+                            f.btConfirmar.PerformClick()
+                            Companhia(f.cbCompanhia, "ATL")
+                            Assert.Equal("2", f.cbIDCaixa.Text)
+                            Bd.Executar(Programa.BaseTestes, "INSERT INTO caixa (IDAgente, IDCompanhia, IDCaixa, dtCaixa, debito, credito) VALUES ('SF', 'ATL', 2, '2026-01-01', 1, 0)")
+                            f.txDescricao.Text = "Fotocópias"
+                            f.btConfirmar.PerformClick()
+                            Dim l As seguros.Lista = Lista(p, p.menuCaixa)
+                            Todos(l)
+                            Seleccionar(l.lvLista, "SF|MUT|1")
+                            l.btPropriedades.PerformClick()
+                            Assert.True(f.lbArquivado.Visible)
+                            Assert.False(f.btConfirmar.Enabled)
+                        End Sub, erros)
+        Assert.Equal(2, erros.Count)
+        Assert.Contains("Existe informação incorrecta. | - Tem de preencher uma Companhia", erros(0))
+        Assert.Equal("O identificador ficou 3 em vez de 2", erros(1))
+        Assert.Equal("Fotocópias", Bd.Escalar(Programa.BaseTestes, "SELECT descricao FROM caixa WHERE IDCompanhia = 'ATL' AND IDCaixa = 3"))
+    End Sub
+
+    ' J33 rules: the sheet of another day holds only that day's collections and movements,
+    ' whatever the time the picker holds.
+    <Fact>
+    Public Sub FolhaDeCaixaOutroDia()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            p.tbFerramentas.GetType.GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.tbFerramentas, {New ToolBarButtonClickEventArgs(p.tbFolhaCaixa)})
+                            Dim f As seguros.FolhaCaixa = Janela(Of seguros.FolhaCaixa)(p)
+                            f.dtDtFolhaCaixa.Value = Today.AddDays(-1).AddHours(23).AddMinutes(59)
+                            f.btFolhaCaixa.PerformClick()
+                            Assert.Equal({100D, 0D, 100D, 100D}, {CDec(f.lbDebito.Text), CDec(f.lbCredito.Text), CDec(f.lbLiquido.Text), CDec(f.lbTotal.Text)})
+                            Assert.Equal("R-20001", f.lvLista.Items(0).SubItems(4).Text)
+                            f.rbCaixa.Checked = True
+                            Assert.Equal(0, Linhas(f.lvLista))
+                        End Sub, erros)
+        Assert.Empty(erros)
+    End Sub
+
+    ' J34 rules: the next statement's number and documents go by company and series (directos);
+    ' a stamp duty that is not a number zeroes the totals and stops Confirmar.
+    <Fact>
+    Public Sub PrestacaoRegras()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            p.miNovoPrestacaoContas.PerformClick()
+                            Dim f As seguros.fichas.FichaPrestacao = Janela(Of seguros.fichas.FichaPrestacao)(p)
+                            Companhia(f.cbCompanhia, "MUT")
+                            Assert.Equal("2", f.cbIDPrestacao.Text)
+                            Assert.Equal(0, Linhas(f.lvRecibos))
+                            f.cbIDPrestacao.Text = "Nova"
+                            f.cbDirectos.SelectedIndex = 1
+                            Sair(f.cbDirectos)
+                            Assert.Equal("1", f.cbIDPrestacao.Text)
+                            f.cbIDPrestacao.Text = "Nova"
+                            Companhia(f.cbCompanhia, "HOR")
+                            Assert.Equal(0, Linhas(f.lvRecibos))
+                            f.txImpSeloReter.Text = "x"
+                            Assert.Equal(0D, CDec(f.lbLiquido.Text))
+                            f.btConfirmar.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal(2, erros.Count)
+        Assert.Contains("Imposto de selo a reter", erros(1))
+        Assert.Equal(1, CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM prestacao")))
+    End Sub
+
+    ' J35 rules: an archived document is not put into the next statement, and the user is told.
+    <Fact>
+    Public Sub ProximaPrestacaoArquivado()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            Dim l As seguros.Lista = Lista(p, p.menuPremios)
+                            Todos(l)
+                            Seleccionar(l.lvLista, "SF|MUT|VID|VI-5001|R-50001")
+                            l.miIncluir.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal(2, erros.Count)
+        Assert.Contains("1 registos não foram actualizados", erros(1))
+        Assert.Equal(False, Bd.Escalar(Programa.BaseTestes, "SELECT prestacao FROM recibos WHERE IDRecibo = 'R-50001'"))
+    End Sub
+
+    ' J36 rules: one document at a time into an old statement; the statement typed must be a
+    ' number and exist for that company and series; a document in no statement is not taken out.
+    <Fact>
+    Public Sub PrestacaoAntigaRegras()
+        Dim erros As New List(Of String)
+        Dim tentativas As New Queue(Of String)({"x", "9"})
+        Programa.Sessao(Sub(p)
+                            Ui.Vigiar(Sub(d)
+                                          Dim e As seguros.Apoio.EscolherPrestacoes = TryCast(d, seguros.Apoio.EscolherPrestacoes)
+                                          If e Is Nothing OrElse Not e.Visible Then Return
+                                          If tentativas.Count = 0 Then
+                                              e.btCancelar.PerformClick()
+                                          Else
+                                              e.txIDPrestacao.Text = tentativas.Dequeue()
+                                              e.btOk.PerformClick()
+                                          End If
+                                      End Sub)
+                            Dim l As seguros.Lista = Lista(p, p.menuPremios, "SF|ATL|AUT|AU-1001|R-10001", "SF|ATL|MRH|MR-2001|R-20001")
+                            l.miIncluirPrestAntiga.PerformClick()
+                            Seleccionar(l.lvLista, "SF|ATL|AUT|AU-1001|R-10001")
+                            l.miIncluirPrestAntiga.PerformClick()
+                            l.miRetirarPrestAntiga.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal({"Só é permitido seleccionar um registo para esta operação", "x não é uma prestação de contas", _
+                      "Prestações de contas 9 não existe ou não é do tipo recibos normais"}, erros.Take(3))
+        Assert.Equal(5, erros.Count)
+        Assert.Contains("1 registos não foram actualizados", erros(4))
+    End Sub
+
+    ' J37 rules: the agent's IRS comes off the net; text that is not a number leaves the figures;
+    ' a saved receipt is only voided with "Anular este recibo" ticked.
+    <Fact>
+    Public Sub ReciboParaCompanhiaRegras()
+        Dim erros As New List(Of String)
+        Bd.Executar(Programa.BaseTestes, "UPDATE agentes SET irs = 20")
+        Programa.Sessao(Sub(p)
+                            p.menuReciboCompanhia.PerformClick()
+                            Dim l As seguros.Lista = Janela(Of seguros.Lista)(p)
+                            l.btNovo.PerformClick()
+                            Dim f As seguros.fichas.ReciboCompanhia = Janela(Of seguros.fichas.ReciboCompanhia)(p)
+                            Assert.Equal("IRS 20%", f.lbIRS.Text)
+                            f.txIliquido.Text = "100"
+                            f.txImpostoSelo.Text = "5"
+                            Assert.Equal({20D, 75D}, {CDec(f.lbIRSValor.Text), CDec(f.lbLiquido.Text)})
+                            Assert.Equal("Setenta e cinco euros", f.txExtenso.Text)
+                            f.txImpostoSelo.Text = "cinco"
+                            Assert.Equal(75D, CDec(f.lbLiquido.Text))
+                            Seleccionar(l.lvLista, "SF||1")
+                            l.btPropriedades.PerformClick()
+                            Assert.Equal("Treze euros e cinquenta cêntimos", f.txExtenso.Text)
+                            f.btConfirmar.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal({"Um recibo no fim de criado só pode ser anulado. Tem de seleccionar a opção ""Anular este recibo""!"}, erros)
+        Assert.Equal(False, Bd.Escalar(Programa.BaseTestes, "SELECT nulo FROM recibosCompanhias WHERE IDRecibo = 1"))
+    End Sub
+
+    ' J38 rules: a fixed-width file; a line of another kind (its condition fails) and a line
+    ' without its keys are left out; leading zeros, implied decimals and a date without
+    ' separators; a missing file, and nothing checked to verify.
+    <Fact>
+    Public Sub ImportacaoFixa()
+        Dim erros As New List(Of String)
+        Dim ficheiro As String = IO.Path.Combine(IO.Path.GetTempPath, "premios-fixo.txt")
+        IO.File.WriteAllLines(ficheiro, {"PRATLAUTAU-1001R-100080001234520261111", "XXATLAUTAU-1001R-100070001234520261111", "PRATLAUTAU-1001"})
+        Dim valores As String() = Nothing
+        Programa.Sessao(Sub(p)
+                            Dim f As seguros.Utilitarios.ImportarCompanhia = Importacao(p)
+                            Modelo(f.miNovo, Sub(m)
+                                                 m.txNome.Text = "Prémios fixos"
+                                                 Campo(m, "IDAgente", Nothing, Nothing, "SF")
+                                                 Campo(m, "campo1", 1, 2)("condicao") = "PR"
+                                                 Campo(m, "IDCompanhia", 3, 3)
+                                                 Campo(m, "IDRamo", 6, 3)
+                                                 Campo(m, "IDApolice", 9, 7)
+                                                 Campo(m, "IDRecibo", 16, 7)
+                                                 Dim r As DataRow = Campo(m, "premioTotal", 23, 8)
+                                                 r("formatarTipo") = seguros.FormatarTipoImportacao.Moeda
+                                                 r("casasDecimais") = 2
+                                                 r("retirarZerosAntes") = True
+                                                 r = Campo(m, "dtCriacao", 31, 8)
+                                                 r("formatarTipo") = seguros.FormatarTipoImportacao.Data
+                                                 r("ano4Digitos") = True
+                                             End Sub)
+                            f.lfFicheiro.pFicheiro = ficheiro & ".falta"
+                            f.btAbrir.PerformClick()
+                            f.lfFicheiro.pFicheiro = ficheiro
+                            f.btAbrir.PerformClick()
+                            Assert.Equal(1, f.lvRegistos.Items.Count)
+                            valores = f.lvRegistos.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(i) i.Text).ToArray
+                            f.cbSeleccao.SelectedIndex = 1
+                            f.btVerificar.PerformClick()
+                            f.cbSeleccao.SelectedIndex = 0
+                            f.btImportar.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal({"Não verificado", "SF", "PR", "ATL", "AUT", "AU-1001", "R-10008"}, valores.Take(7))
+        Assert.Equal({123.45, #11/11/2026#}, {CObj(CDbl(valores(7))), CObj(CDate(valores(8)))})
+        Assert.Equal(4, erros.Count)
+        Assert.Equal("O ficheiro " & ficheiro & ".falta não existe", erros(0))
+        Assert.Equal("Não seleccionou nenhum registo para verificar", erros(1))
+        Assert.Equal("PR,123.45,2026-11-11", Bd.Escalar(Programa.BaseTestes, "SELECT CONCAT(campo1, ',', premioTotal, ',', CAST(dtCriacao AS date)) FROM recibos WHERE IDRecibo = 'R-10008'"))
+    End Sub
+
+    ' J38 rules: tomadores found by name: a known name takes its number (and is there already), an
+    ' unknown one the agent's next free number.
+    <Fact>
+    Public Sub ImportacaoTomadoresPorNome()
+        Dim erros As New List(Of String)
+        Dim ficheiro As String = IO.Path.Combine(IO.Path.GetTempPath, "tomadores.txt")
+        IO.File.WriteAllLines(ficheiro, {"Ana Rita Costa|Évora", "JOÃO MANUEL SILVA|Lisboa"})
+        Programa.Sessao(Sub(p)
+                            Dim f As seguros.Utilitarios.ImportarCompanhia = Importacao(p)
+                            Modelo(f.miNovo, Sub(m)
+                                                 m.txNome.Text = "Tomadores"
+                                                 m.cbTabela.SelectedIndex = 6
+                                                 m.rbDelimitador.Checked = True
+                                                 m.txCaracterSeparador.Text = "|"
+                                                 Campo(m, "IDAgente", Nothing, Nothing, "SF")
+                                                 Campo(m, "IDEntidade", 1)("procuraComNome") = True
+                                                 Campo(m, "nome", 1)
+                                                 Campo(m, "localidade", 2)
+                                             End Sub)
+                            f.lfFicheiro.pFicheiro = ficheiro
+                            f.btAbrir.PerformClick()
+                            Assert.Equal({"5", "1"}, f.lvRegistos.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                            f.btImportar.PerformClick()
+                        End Sub, erros, resposta:=DialogResult.Yes)
+        Assert.Equal(2, erros.Count)
+        Assert.Equal("Ana Rita Costa,Évora", Bd.Escalar(Programa.BaseTestes, "SELECT CONCAT(nome, ',', localidade) FROM entidades WHERE IDEntidade = '5'"))
+    End Sub
+
+    ' J39 rules: a model needs a name, and a default file that exists; the preferred model comes
+    ' first in the list.
+    <Fact>
+    Public Sub ModelosRegras()
+        Dim erros As New List(Of String)
+        Programa.Sessao(Sub(p)
+                            Dim f As seguros.Utilitarios.ImportarCompanhia = Importacao(p)
+                            Modelo(f.miNovo, Sub(m) m.lfFicheiro.pFicheiro = "/nenhum/ficheiro.txt")
+                            Modelo(f.miNovo, Sub(m) m.txNome.Text = "Estornos")
+                            Modelo(f.miNovo, Sub(m)
+                                                 m.txNome.Text = "Credores"
+                                                 m.chPreferencial.Checked = True
+                                             End Sub)
+                            Modelo(f.miNovo, Sub(m) m.txNome.Text = "Ramos")
+                            Assert.Equal(3, f.lvModelos.Items.Count)
+                            Assert.Equal("Credores", f.lvModelos.Items(0).Text)
+                        End Sub, erros)
+        Assert.Single(erros)
+        Assert.Contains("- O ficheiro não existe", erros(0))
+        Assert.Contains("Tem de preencher um nome", erros(0))
+    End Sub
+
     ' Opens a list from its menu and selects the row whose key is ids.
-    Private Shared Function Lista(ByVal p As seguros.Principal, ByVal menu As MenuItem, ByVal ids As String) As seguros.Lista
+    Private Shared Function Lista(ByVal p As seguros.Principal, ByVal menu As MenuItem, ByVal ParamArray ids() As String) As seguros.Lista
         menu.PerformClick()
         Application.DoEvents()
         Dim l As seguros.Lista = CType(p.ActiveMdiChild, seguros.Lista)
-        Seleccionar(l, ids)
+        Seleccionar(l.lvLista, ids)
         Return l
     End Function
+
+    ' On the filter's page the list's conditions go (its fields stay), and it is filtered again.
+    Private Shared Sub Todos(ByVal l As seguros.Lista)
+        l.tbPrincipal.SelectedTab = l.tbFiltro
+        For Each c As DataRow In l.pFiltro.pDsApoio.Tables("Filtro").Rows
+            c("IDOperador") = 0
+        Next
+        l.btFiltrar.PerformClick()
+    End Sub
 
     ' Answers Mono's file dialog with the file's path, as a user types it and presses Save/Open.
     Private Shared Sub Ficheiro(ByVal d As Form, ByVal caminho As String)
@@ -401,8 +646,8 @@ Public Class CaixaPrestacoes
     End Function
 
     ' Selects the list's row whose key (the IDs joined by "|") is ids, and only it.
-    Private Shared Sub Seleccionar(ByVal l As seguros.Lista, ByVal ParamArray ids() As String)
-        For Each i As seguros.Quaritix.ListViewElemento In l.lvLista.Items
+    Private Shared Sub Seleccionar(ByVal l As ListView, ByVal ParamArray ids() As String)
+        For Each i As seguros.Quaritix.ListViewElemento In l.Items
             i.Selected = i.pIDs IsNot Nothing AndAlso ids.Contains(CStr(CallByName(i.pIDs, "pIDs", CallType.Get)))
         Next
     End Sub
