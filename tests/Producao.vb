@@ -292,7 +292,8 @@ Public Class Producao
         Assert.Equal("Automóvel", Valor("SELECT nome FROM ramos WHERE IDCompanhia='MUT' AND IDRamo='AUT'"))
     End Sub
 
-    ' J25: the certificate lists of proposals and of policies; Propriedades opens the card.
+    ' J25: the certificate lists of proposals and of policies (from the menu, and a policy's from
+    ' "Certificados" in the list's related records); Propriedades opens the card.
     <Fact>
     Public Sub ListasDeCertificados()
         Programa.NovaBaseTestes()
@@ -313,9 +314,14 @@ Public Class Producao
                             visto.Add(Ids(lt))
                             Abrir(lt, "SF|MUT|VID|VI-5001")
                             visto.Add(p.ActiveMdiChild.GetType.Name & "|" & Janela(Of seguros.fichas.FichaApolice)(p).txIDApolice.Text)
+                            lt = Lista(p, p.menuApolicesFicha)
+                            Abrir(lt, "SF|MUT|VID|VI-5001")
+                            lt.miCertificados.PerformClick()
+                            Application.DoEvents()
+                            visto.Add(CType(p.ActiveMdiChild, seguros.Lista).lbTitulo.Text & "|" & Ids(CType(p.ActiveMdiChild, seguros.Lista)))
                         End Sub, erros)
         Assert.Empty(erros)
-        Assert.Equal({"SF|HOR|ATR|P-3003", "FichaProposta|P-3003", "SF|MUT|VID|VI-5001", "FichaApolice|VI-5001"}, visto)
+        Assert.Equal({"SF|HOR|ATR|P-3003", "FichaProposta|P-3003", "SF|MUT|VID|VI-5001", "FichaApolice|VI-5001", "Certificados de VI-5001   1 registo(s)|SF|MUT|VID|VI-5001"}, visto)
     End Sub
 
 End Class

@@ -141,7 +141,9 @@ Public Class Recibos
 
     ' J29: "Cobrar" on the premium's card proposes collection 1 for what is owed; a second one is
     ' found by scanning the receipt's barcode; the debt view then shows the receipt paid; an
-    ' existing collection opens from its list and is changed; the three lists show them.
+    ' existing collection opens from its list and is changed, "Ver ficha" opens the receipt; the
+    ' three lists show them, and the
+    ' premium list's "Cobranças" (related records) shows the receipt's own.
     <Fact>
     Public Sub CobrarPremioPeloCartaoEPeloCodigoDeBarras()
         Programa.NovaBaseTestes()
@@ -167,16 +169,24 @@ Public Class Recibos
                             visto.Add(Cobranca(c) & "|" & c.cbTipoCobranca.mValor1SeleccionadoStr)
                             c.txValor.Text = "610"
                             Producao.Clicar(c.btConfirmar)
+                            Producao.Abrir(lt, "SF|HOR|ATR|AT-3001|R-30001|2")
+                            Producao.Clicar(c.btFicha)
+                            visto.Add(p.ActiveMdiChild.GetType.Name & "|" & Producao.Janela(Of seguros.fichas.FichaPremio)(p).txIDRecibo.Text)
                             For Each m In {p.MenuCobrancasPremios, p.MenuCobrancasEstornos, p.MenuCobrancasSinistros}
                                 visto.Add(Producao.Ids(Producao.Lista(p, m)))
                             Next
+                            lt = Producao.Lista(p, p.menuPremios)
+                            Producao.Abrir(lt, "SF|HOR|ATR|AT-3001|R-30001")
+                            lt.miCobrancas.PerformClick()
+                            Application.DoEvents()
+                            visto.Add(Producao.Ids(CType(p.ActiveMdiChild, seguros.Lista)))
                         End Sub, erros)
         Assert.Empty(erros)
         Assert.Equal({"Cobrança de Prémio|R-30001|AT-3001|1|620|Padaria Central, Lda.|Adicionar", "20",
                       "R-30001|AT-3001|2|20|Padaria Central, Lda.|Adicionar", "0/" & Date.Today.ToString("yyyy-MM-dd"),
-                      "R-30001|AT-3001|1|600|Padaria Central, Lda.|Actualizar|MB",
+                      "R-30001|AT-3001|1|600|Padaria Central, Lda.|Actualizar|MB", "FichaPremio|R-30001",
                       "SF|ATL|AUT|AU-1001|R-10001|1,SF|HOR|ATR|AT-3001|R-30001|1,SF|HOR|ATR|AT-3001|R-30001|2,SF|ATL|MRH|MR-2001|R-20001|1,SF|MUT|VID|VI-5001|R-50001|1",
-                      "SF|ATL|AUT|AU-1001|E-10001|1", "SF|ATL|AUT|AU-1001|S-10001|1"}, visto)
+                      "SF|ATL|AUT|AU-1001|E-10001|1", "SF|ATL|AUT|AU-1001|S-10001|1", "SF|HOR|ATR|AT-3001|R-30001|1,SF|HOR|ATR|AT-3001|R-30001|2"}, visto)
         Assert.Equal("1:610,2:20", Valor("SELECT GROUP_CONCAT(CONCAT(IDCobranca,':',valor) ORDER BY IDCobranca) FROM recibosCobrancas WHERE IDRecibo='R-30001'"))
     End Sub
 
@@ -222,7 +232,8 @@ Public Class Recibos
 
     ' J30: "Devolver" on the premium's and claim receipt's cards, and Novo > Devolução with the
     ' document switched to Estorno, return them to the company: each is archived (its card can no
-    ' longer be saved) and shows in its returns list.
+    ' longer be saved) and shows in its returns list, which opens the return again ("Ver ficha"
+    ' then opens the receipt).
     <Fact>
     Public Sub DevolverPremioEstornoESinistro()
         Programa.NovaBaseTestes()
@@ -251,10 +262,13 @@ Public Class Recibos
                             For Each m In {p.MenuRecibosDevolucoes, p.MenuEstornosDevolucoes, p.MenuSinistrosDevolucoes}
                                 visto.Add(Producao.Ids(Producao.Lista(p, m)))
                             Next
+                            Producao.Abrir(Producao.Lista(p, p.MenuRecibosDevolucoes), "SF|HOR|ATR|AT-3001|R-30001")
+                            Producao.Clicar(d.btFicha)
+                            visto.Add(d.pModo.ToString & "|" & d.cbMotivo.mValor1SeleccionadoStr & "|" & p.ActiveMdiChild.GetType.Name)
                         End Sub, erros)
         Assert.Empty(erros)
         Assert.Equal({"Devolução de Prémio|R-30001|AT-3001|Padaria Central, Lda.", "True|False", "Devolução de Estorno|João Manuel Silva|SELECT IDMotivoDevolucao, nome FROM motivosDevolucoes", "Devolução de Sinistro|S-10001",
-                      "SF|HOR|ATR|AT-3001|R-30001,SF|HOR|AUT|AU-3002|R-30002", "SF|ATL|AUT|AU-1001|E-10001", "SF|ATL|AUT|AU-1001|S-10001"}, visto)
+                      "SF|HOR|ATR|AT-3001|R-30001,SF|HOR|AUT|AU-3002|R-30002", "SF|ATL|AUT|AU-1001|E-10001", "SF|ATL|AUT|AU-1001|S-10001", "Actualizar|FPG|FichaPremio"}, visto)
         Assert.Equal("FPG/1/1/1", Valor("SELECT CONCAT(d.IDMotivoDevolucao,'/',r.arquivado,'/',(SELECT arquivado FROM estornos WHERE IDEstorno='E-10001'),'/',(SELECT arquivado FROM sinistros WHERE IDSinistro='S-10001')) FROM recibosDevolucoes d JOIN recibos r ON r.IDRecibo = d.IDRecibo WHERE d.IDRecibo='R-30001'"))
     End Sub
 
