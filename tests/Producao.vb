@@ -76,7 +76,7 @@ Public Class Producao
     End Function
 
     Private Shared Function Valor(ByVal sql As String) As String
-        Return CStr(Bd.Escalar(Programa.BaseTestes, sql))
+        Return Convert.ToString(Bd.Escalar(Programa.BaseTestes, sql))
     End Function
 
     ' Adds a row to a card's grid as the user types one.
@@ -90,7 +90,8 @@ Public Class Producao
     End Sub
 
     ' J19: a new proposal from the list's Novo, with the tomador's address copied by "Morada de
-    ' cobrança" and a certificate; the list and the card show it again.
+    ' cobrança" and a certificate; the list and the card show it again. Without a tomador neither
+    ' the address button nor Confirmar goes on.
     <Fact>
     Public Sub PropostaNovaComMoradaDoTomadorECertificado()
         Programa.NovaBaseTestes()
@@ -102,6 +103,7 @@ Public Class Producao
                             Dim f = Janela(Of seguros.fichas.FichaProposta)(p)
                             Chaves(f.txIDProposta, "P-9001", f.cbCompanhia, "ATL", f.cbRamo, "AUT")
                             Clicar(f.btMoradaCobranca)
+                            Clicar(f.btConfirmar)
                             Escolher(f.cbEntidade, "2")
                             Clicar(f.btMoradaCobranca)
                             f.txDtInicio.Text = Format(New Date(2027, 1, 1), "d")
@@ -110,14 +112,17 @@ Public Class Producao
                             Abrir(Lista(p, p.menuPropostasFicha), "SF|ATL|AUT|P-9001")
                             visto = f.pModo.ToString & "|" & f.txMoradaPagamento.Text & "|" & CType(f.dgCertificados.DataSource, DataTable).Rows.Count
                         End Sub, erros)
-        Assert.Equal({"Tem de escolher um tomador"}, erros)
+        Assert.Equal(2, erros.Count)
+        Assert.Equal("Tem de escolher um tomador", erros(0))
+        Assert.StartsWith("Erro: Existe informação incorrecta.", erros(1))
+        Assert.Contains("- Tem de preencher um tomador", erros(1))
         Assert.Equal("Avenida Central, 40/Braga/4710-229 Braga/2027-01-01", Valor("SELECT CONCAT(moradaPagamento,'/',localidadePagamento,'/',codPostalPagamento,'/',DATE(dtInicio)) FROM propostas WHERE IDProposta='P-9001'"))
         Assert.Equal("C-1", Valor("SELECT IDCertificado FROM propostasCertificados WHERE IDProposta='P-9001'"))
         Assert.Equal("Actualizar|Avenida Central, 40|1", visto)
     End Sub
 
-    ' J20: "Converter" on the proposal's card approves it as a new policy; the approved list opens
-    ' the approval again, locked.
+    ' J20: "Converter" on the proposal's card approves it as a new policy (with its certificate);
+    ' the approved list opens the approval again, its policy number locked, and saves a change.
     <Fact>
     Public Sub AprovarConverteAPropostaEmApolice()
         Programa.NovaBaseTestes()
@@ -139,6 +144,8 @@ Public Class Producao
                             visto.Add(Ids(lt))
                             Abrir(lt, "SF|HOR|ATR|P-3003")
                             visto.Add(a.txIDApolice.Text & "|" & a.txIDApolice.Enabled & "|" & a.lbArquivado.Visible & "|" & a.pModo.ToString)
+                            a.txObservacoes.Text = "Aceite por telefone"
+                            Clicar(a.btConfirmar)
                             visto.Add(Ids(Lista(p, p.menuPropostasFicha)))
                             f.Activate()
                             Clicar(f.btActualizar)
@@ -146,7 +153,7 @@ Public Class Producao
                         End Sub, erros)
         Assert.Equal({"P-3003|HOR|ATR|Adicionar", "SF|HOR|ATR|P-3003,SF|MUT|VID|P-5001", "AT-9001|False|True|Actualizar", "", "True|False|False"}, visto)
         Assert.Equal("3/C-3", Valor("SELECT CONCAT(a.IDEntidade,'/',c.IDCertificado) FROM apolices a JOIN apolicesCertificados c ON c.IDApolice = a.IDApolice WHERE a.IDApolice='AT-9001' AND a.IDCompanhia='HOR'"))
-        Assert.Equal("1/AT-9001/ACE", Valor("SELECT CONCAT(p.arquivado,'/',p.IDApolice,'/',a.IDMotivoAprovacao) FROM propostas p JOIN propostasAprovacoes a ON a.IDProposta = p.IDProposta WHERE p.IDProposta='P-3003'"))
+        Assert.Equal("1/AT-9001/ACE/Aceite por telefone", Valor("SELECT CONCAT(p.arquivado,'/',p.IDApolice,'/',a.IDMotivoAprovacao,'/',a.observacoes) FROM propostas p JOIN propostasAprovacoes a ON a.IDProposta = p.IDProposta WHERE p.IDProposta='P-3003'"))
         Assert.Empty(erros)
     End Sub
 

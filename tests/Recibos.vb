@@ -30,7 +30,7 @@ Public Class Recibos
     End Function
 
     Private Shared Function Valor(ByVal sql As String) As String
-        Return CStr(Bd.Escalar(Programa.BaseTestes, sql))
+        Return Convert.ToString(Bd.Escalar(Programa.BaseTestes, sql))
     End Function
 
     ' Adds the named fields of the list's field library to its filter, as the user does on the
@@ -78,7 +78,7 @@ Public Class Recibos
         Assert.Equal("João Manuel Silva|Adicionar", visto(0))
         Assert.Equal({CStr(10), CStr(12.5)}, {CDbl(visto(1)).ToString, CDbl(visto(2)).ToString})
         Assert.EndsWith("Dt.Últ.Cobrança=; Em divida=" & Format(120, "N"), visto(3))
-        Assert.EndsWith("Dt.Últ.Cobrança=" & Format(New Date(2026, 12, 14), "d") & "; Em divida=" & Format(80, "N"), visto(4))
+        Assert.EndsWith("Dt.Últ.Cobrança=" & Format(Date.Today.AddDays(-1), "d") & "; Em divida=" & Format(80, "N"), visto(4))
         Assert.Equal("ADI/120/12.5/9000100090001/1/Aviso", Valor("SELECT CONCAT(r.IDTipoRecibo,'/',r.premioTotal,'/',r.comissaoAngariacao + r.comissaoCobranca,'/',r.codBarras,'/',r.IDEntidade,'/',d.nome) FROM recibos r JOIN recibosDocumentos d ON d.IDRecibo = r.IDRecibo WHERE r.IDRecibo='R-90001'"))
     End Sub
 
