@@ -272,8 +272,8 @@ Public Class Recibos
         Assert.Equal("FPG/1/1/1", Valor("SELECT CONCAT(d.IDMotivoDevolucao,'/',r.arquivado,'/',(SELECT arquivado FROM estornos WHERE IDEstorno='E-10001'),'/',(SELECT arquivado FROM sinistros WHERE IDSinistro='S-10001')) FROM recibosDevolucoes d JOIN recibos r ON r.IDRecibo = d.IDRecibo WHERE d.IDRecibo='R-30001'"))
     End Sub
 
-    ' J31: a new claim report with an injured party, listed under "sinistrados em participações"
-    ' and opened again with its grid.
+    ' J31: a new claim report with an injured party and a document, listed under "sinistrados em
+    ' participações" and opened again with its grid.
     <Fact>
     Public Sub ParticipacaoNovaComSinistrados()
         Programa.NovaBaseTestes()
@@ -289,6 +289,7 @@ Public Class Recibos
                             Producao.Escolher(f.cbMotivoParticipacao, "QUE")
                             f.txDtSinistro.Text = Format(New Date(2026, 12, 10), "d")
                             Producao.NovaLinha(f.dgSinistrados, "IDSinistrado", 1, "descricao", "Empregado de balcão")
+                            Producao.NovaLinha(f.gdDocumentos.dgGrelha, "IDDocumento", "D1", "nome", "Relatório médico")
                             Producao.Clicar(f.btConfirmar)
                             lt = Producao.Lista(p, p.miSinistradosParticipacoes)
                             visto.Add(Producao.Ids(lt))
@@ -299,7 +300,7 @@ Public Class Recibos
         Assert.Empty(erros)
         Assert.Equal({"Padaria Central, Lda.|Adicionar", "SF|ATL|AUT|AU-1001|PA-1001,SF|ATL|MRH|MR-2001|PA-2001,SF|HOR|ATR|AT-3001|PA-9001", "Actualizar|1|Rui Pedro Costa"},
                      {visto(0), String.Join(",", visto(1).Split(","c).OrderBy(Function(x) x)), visto(2)})
-        Assert.Equal("3/2026-12-10/ATR/Empregado de balcão", Valor("SELECT CONCAT(p.IDEntidade,'/',DATE(p.dtSinistro),'/',p.IDTipoParticipacao,'/',s.descricao) FROM participacoes p JOIN participacoes_sinistrados s ON s.IDParticipacao = p.IDParticipacao WHERE p.IDParticipacao='PA-9001'"))
+        Assert.Equal("3/2026-12-10/ATR/Empregado de balcão/Relatório médico", Valor("SELECT CONCAT(p.IDEntidade,'/',DATE(p.dtSinistro),'/',p.IDTipoParticipacao,'/',s.descricao,'/',d.nome) FROM participacoes p JOIN participacoes_sinistrados s ON s.IDParticipacao = p.IDParticipacao JOIN participacoesDocumentos d ON d.IDParticipacao = p.IDParticipacao WHERE p.IDParticipacao='PA-9001'"))
     End Sub
 
 End Class
