@@ -3,8 +3,9 @@
 ' loads the named file and holds the logon, parameter values, formulas and selection formula the
 ' program gives it; CrystalReportViewer.vb shows them.
 '
-' A report file is plain text, one item a line. An empty file (the placeholders the program ships)
-' is a report with no tables, parameters, formulas or subreports. Lines:
+' A report file is plain text, one item a line; an empty file is a report with no tables,
+' parameters, formulas or subreports. The placeholders in src/relatorios/ name the tables and fields
+' that the program's filters check against the report (Impressao.mChamarRelatorio). Lines:
 '   table NAME FIELD FIELD ...   a database table and the fields the report uses from it
 '   parameter NAME               a parameter field
 '   formula NAME [TEXT]          a formula field and its text
