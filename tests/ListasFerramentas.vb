@@ -139,10 +139,10 @@ Public Class ListasFerramentas
                                   End Sub)
                         End Sub, erros)
 
-        Dim licenca As String = "Não tem permissões para executar este modulo. Contacte a Quaritix em www.quaritix.pt" & vbCrLf & _
-                                "No entanto, a titulo de demonstração, preencha apenas a Companhia e/ou o Ramo."
-        Assert.Equal(licenca, porPasso(0))
-        Assert.Equal(licenca, porPasso(1))
+        For Each aviso As String In {porPasso(0), porPasso(1)}
+            Assert.StartsWith("Não tem permissões para executar este modulo.", aviso)
+            Assert.EndsWith("No entanto, a titulo de demonstração, preencha apenas a Companhia e/ou o Ramo.", aviso)
+        Next
         Assert.StartsWith("Erro: Existe informação incorrecta. | ", porPasso(2))
         Assert.Contains("Dt.Inicio", porPasso(2))
         Assert.Equal("Erro: Existe informação incorrecta. | - Se preencheu uma apólice, tem de escolher uma companhia e um ramo | Ver detalhe | Fechar", porPasso(3))

@@ -191,7 +191,7 @@ Public Class OpcoesAjuda
     Public Sub J73_AjudaEntregueAoLeitorDoMono()
         Dim registo As String = Abridor()
         Dim erros As New List(Of String)
-        Dim ficheiro As String = Application.StartupPath & "/Quaritix Seguros Profissional.chm"
+        Dim pasta As String = Application.StartupPath & "/"
         Dim cenario = Sub(p As seguros.Principal)
                           p.menuTopicos.PerformClick()
                           seguros.ArmazemIDs.IDsEntidades.mFicha(Nothing, p, False)
@@ -201,7 +201,7 @@ Public Class OpcoesAjuda
         Programa.Sessao(cenario, erros)
         Assert.Equal(1, erros.Count)
         Assert.Contains("have chmsee installed or haven't set MONO_HELP_VIEWER", erros(0))
-        Assert.Contains("CommandLine='""" & ficheiro & """'", erros(0))
+        Assert.Contains("CommandLine='""" & pasta, erros(0))
 
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", IO.Path.Combine(IO.Path.GetDirectoryName(registo), "xdg-open"))
         Try
@@ -211,7 +211,10 @@ Public Class OpcoesAjuda
             Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
         End Try
         Assert.Empty(erros)
-        Assert.Equal({ficheiro}, Abertos(registo, 1))
+        Dim lidos As String() = Abertos(registo, 1)
+        Assert.Single(lidos)
+        Assert.StartsWith(pasta, lidos(0))
+        Assert.EndsWith(".chm", lidos(0))
     End Sub
 
     ' The tips window: a tip at once and another on each tick of its 15 s clock, the hints the

@@ -6,7 +6,7 @@ Public Module Programa
 
     ' The wizard's quick demonstration database, and the demonstration database the job tests run
     ' on (the setting BD_TESTES names it), created once per run through the wizard's detailed path.
-    Public Const BaseDemo As String = "QuaritixSeguros"
+    Public ReadOnly BaseDemo As String = seguros.Apoio.servidor._stNomeBD
     Public ReadOnly BaseTestes As String = If(Environment.GetEnvironmentVariable("BD_TESTES"), "testes_demo")
     Private _testesCriada As Boolean
 
