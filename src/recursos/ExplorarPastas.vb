@@ -1,12 +1,11 @@
 Imports System.Windows.Forms.DialogResult
-Imports System.Windows.Forms.Design
 Namespace recursos
 Public Class ExplorarPastas
-    Inherits FolderNameEditor
 
     Private _stDescricao As String = "Escolha uma pasta:"
     Private _stDir As String = String.Empty
-    Private _fbExplorador As New FolderBrowser
+    ' The folder dialog of Windows Forms: Mono's FolderNameEditor.FolderBrowser has no ShowDialog.
+    Private _fbExplorador As New Windows.Forms.FolderBrowserDialog
 
     Public Property pDescricao() As String
         Get
@@ -34,11 +33,11 @@ Public Class ExplorarPastas
     End Property
     Public Function mMostrar() As Windows.Forms.DialogResult
         _fbExplorador.Description = _stDescricao
-        _fbExplorador.StartLocation = FolderBrowserFolder.MyComputer
+        _fbExplorador.RootFolder = Environment.SpecialFolder.MyComputer
         mMostrar = _fbExplorador.ShowDialog()
         ' Any result other than OK clears the path from an earlier choice.
         If mMostrar = OK Then
-            _stDir = _fbExplorador.DirectoryPath
+            _stDir = _fbExplorador.SelectedPath
         Else
             _stDir = String.Empty
         End If
