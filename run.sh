@@ -43,12 +43,14 @@ case "${1:-}" in
         mariadb_up
         sqlserver_up
         cd tests/bin/Debug/net48
-        # The tests keep the program's settings in a registry of their own, not the machine's.
+        # The tests keep the program's settings in a registry of their own, not the machine's, and
+        # start with a home of their own (Mono's dialogs remember their last folder under ~/.mono).
         export MONO_REGISTRY_PATH="${MONO_REGISTRY_PATH:-$PWD/registo}"
+        rm -rf casa && mkdir casa
         # The runner sits beside the program, whose Application.StartupPath holds script/ and relatorios/.
         cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.* .
         rc=0
-        xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml resultado.xml "${@:2}" || rc=$?
+        HOME="$PWD/casa" xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml resultado.xml "${@:2}" || rc=$?
         python3 -c "import xml.etree.ElementTree as E;a=E.parse('resultado.xml').getroot().find('assembly');print('%s passed, %d failed'%(a.get('passed'),int(a.get('failed'))+int(a.get('errors'))))"
         exit $rc
         ;;
