@@ -165,11 +165,11 @@ Public Class CaixaPrestacoes
     Public Sub ProximaPrestacao()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            For Each l In {Lista(p, p.menuPremios, "SF|ATL|AUT|AU-1001|R-10001"), Lista(p, p.menuEstornos, "SF|ATL|AUT|AU-1001|E-10001"), _
-                                           Lista(p, p.menuSinistros, "SF|ATL|AUT|AU-1001|S-10001"), Lista(p, p.menuCaixa, "SF|ATL|1")}
+                            For Each l In {AbrirLista(p, p.menuPremios, "SF|ATL|AUT|AU-1001|R-10001"), AbrirLista(p, p.menuEstornos, "SF|ATL|AUT|AU-1001|E-10001"), _
+                                           AbrirLista(p, p.menuSinistros, "SF|ATL|AUT|AU-1001|S-10001"), AbrirLista(p, p.menuCaixa, "SF|ATL|1")}
                                 l.miIncluir.PerformClick()
                             Next
-                            Lista(p, p.menuPremios, "SF|HOR|ATR|AT-3001|R-30001").miRetirar.PerformClick()
+                            AbrirLista(p, p.menuPremios, "SF|HOR|ATR|AT-3001|R-30001").miRetirar.PerformClick()
                         End Sub, erros, resposta:=DialogResult.Yes)
         Assert.Equal({"incluir", "incluir", "incluir", "incluir", "retirar"}, erros.Select(Function(e) e.Split(" "c)(2)))
         Assert.Equal("1,1,1,1,0", Bd.Escalar(Programa.BaseTestes, "SELECT CONCAT((SELECT prestacao FROM recibos WHERE IDRecibo = 'R-10001'), ',', " & _
@@ -376,7 +376,7 @@ Public Class CaixaPrestacoes
                             Bd.Executar(Programa.BaseTestes, "INSERT INTO caixa (IDAgente, IDCompanhia, IDCaixa, dtCaixa, debito, credito) VALUES ('SF', 'ATL', 2, '2026-01-01', 1, 0)")
                             f.txDescricao.Text = "Fotocópias"
                             f.btConfirmar.PerformClick()
-                            Dim l As seguros.Lista = Lista(p, p.menuCaixa)
+                            Dim l As seguros.Lista = AbrirLista(p, p.menuCaixa)
                             Todos(l)
                             Seleccionar(l.lvLista, "SF|MUT|1")
                             l.btPropriedades.PerformClick()
@@ -439,7 +439,7 @@ Public Class CaixaPrestacoes
     Public Sub ProximaPrestacaoArquivado()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Dim l As seguros.Lista = Lista(p, p.menuPremios)
+                            Dim l As seguros.Lista = AbrirLista(p, p.menuPremios)
                             Todos(l)
                             Seleccionar(l.lvLista, "SF|MUT|VID|VI-5001|R-50001")
                             l.miIncluir.PerformClick()
@@ -466,7 +466,7 @@ Public Class CaixaPrestacoes
                                               e.btOk.PerformClick()
                                           End If
                                       End Sub)
-                            Dim l As seguros.Lista = Lista(p, p.menuPremios, "SF|ATL|AUT|AU-1001|R-10001", "SF|ATL|MRH|MR-2001|R-20001")
+                            Dim l As seguros.Lista = AbrirLista(p, p.menuPremios, "SF|ATL|AUT|AU-1001|R-10001", "SF|ATL|MRH|MR-2001|R-20001")
                             l.miIncluirPrestAntiga.PerformClick()
                             Seleccionar(l.lvLista, "SF|ATL|AUT|AU-1001|R-10001")
                             l.miIncluirPrestAntiga.PerformClick()
@@ -601,15 +601,6 @@ Public Class CaixaPrestacoes
         Assert.Contains("Tem de preencher um nome", erros(0))
     End Sub
 
-    ' Opens a list from its menu and selects the row whose key is ids.
-    Private Shared Function Lista(ByVal p As seguros.Principal, ByVal menu As MenuItem, ByVal ParamArray ids() As String) As seguros.Lista
-        menu.PerformClick()
-        Application.DoEvents()
-        Dim l As seguros.Lista = CType(p.ActiveMdiChild, seguros.Lista)
-        Seleccionar(l.lvLista, ids)
-        Return l
-    End Function
-
     ' On the filter's page the list's conditions go (its fields stay), and it is filtered again.
     Private Shared Sub Todos(ByVal l As seguros.Lista)
         l.tbPrincipal.SelectedTab = l.tbFiltro
@@ -644,13 +635,6 @@ Public Class CaixaPrestacoes
     Private Shared Function Documentos(ByVal g As seguros.recursos.grelhaDocumentos) As DataTable
         Return CType(g.dgGrelha.DataSource, DataTable)
     End Function
-
-    ' Selects the list's row whose key (the IDs joined by "|") is ids, and only it.
-    Private Shared Sub Seleccionar(ByVal l As ListView, ByVal ParamArray ids() As String)
-        For Each i As seguros.Quaritix.ListViewElemento In l.Items
-            i.Selected = i.pIDs IsNot Nothing AndAlso ids.Contains(CStr(CallByName(i.pIDs, "pIDs", CallType.Get)))
-        Next
-    End Sub
 
     ' Types the company's code in the combo, presses F2, picks it and leaves the field.
     Private Shared Sub Companhia(ByVal cb As seguros.Quaritix.QuaritixComboBox, ByVal codigo As String)

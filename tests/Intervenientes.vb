@@ -33,23 +33,6 @@ Public Class Intervenientes
         Return p.MdiChildren.OfType(Of T).LastOrDefault
     End Function
 
-    ' Opens a list from its menu and selects the record whose IDs ("SF|3") are given.
-    Private Shared Function Lista(ByVal p As seguros.Principal, ByVal menu As MenuItem, Optional ByVal ids As String = Nothing) As seguros.Lista
-        menu.PerformClick()
-        Application.DoEvents()
-        ' A list already open is brought forward and refreshed.
-        Dim lt As seguros.Lista = CType(p.ActiveMdiChild, seguros.Lista)
-        If ids IsNot Nothing Then Seleccionar(lt.lvLista, ids)
-        Return lt
-    End Function
-
-    Private Shared Sub Seleccionar(ByVal lista As ListView, ByVal ids As String)
-        For Each it As ListViewItem In lista.Items
-            Dim chave As Object = CType(it, seguros.Quaritix.ListViewElemento).pIDs
-            it.Selected = chave IsNot Nothing AndAlso CStr(CallByName(chave, "pIDs", CallType.Get)) = ids
-        Next
-    End Sub
-
     ' Types into a key field and moves on to the next field, whose Leave looks the key up.
     Private Shared Sub Chave(ByVal caixa As TextBox, ByVal seguinte As Control, ByVal valor As String)
         caixa.Focus()
@@ -154,7 +137,7 @@ Public Class Intervenientes
     Public Sub J9_TomadorNovoGravadoComContactosEDocumentosEReaberto()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Dim lt As seguros.Lista = Lista(p, p.menuEntidades)
+                            Dim lt As seguros.Lista = AbrirLista(p, p.menuEntidades)
                             Dim antes As Integer = lt.lvLista.Items.Count
                             lt.btNovo.PerformClick()
                             Dim f As FichaEntidade = Filho(Of FichaEntidade)(p)
@@ -268,7 +251,7 @@ Public Class Intervenientes
                             IO.Directory.CreateDirectory(repositorio)
                             IO.File.Delete(repositorio & "carta.txt")
                             IO.File.Delete(repositorio & "foto.txt")
-                            Lista(p, p.menuEntidades, "SF|4").btPropriedades.PerformClick()
+                            AbrirLista(p, p.menuEntidades, "SF|4").btPropriedades.PerformClick()
                             Dim f As FichaEntidade = Filho(Of FichaEntidade)(p)
                             Dim g As seguros.recursos.grelhaDocumentos = f.gdDocumentos
                             Linha(g.dgGrelha, "IDDocumento", "D1", "nome", "Apólice")
@@ -317,7 +300,7 @@ Public Class Intervenientes
     Public Sub J10_CredorNovoComContactosEDocumentos()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Lista(p, p.menuCredores, "SF|BN").btPropriedades.PerformClick()
+                            AbrirLista(p, p.menuCredores, "SF|BN").btPropriedades.PerformClick()
                             Dim f As FichaCredor = Filho(Of FichaCredor)(p)
                             Assert.Equal("Banco do Norte, S.A.", f.txNome.Text)
                             Clicar(f.btNovo)
@@ -338,7 +321,7 @@ Public Class Intervenientes
                             p.miNovoSinistrado.PerformClick()
                             Dim f As FichaSinistrado = Filho(Of FichaSinistrado)(p)
                             Parte(f.txIDSinistrado, f.txNome, f.dgContactos, f.gdDocumentos, f.btConfirmar, "3", "Paulo Reis")
-                            Lista(p, p.menuSinistrados, "SF|3").btPropriedades.PerformClick()
+                            AbrirLista(p, p.menuSinistrados, "SF|3").btPropriedades.PerformClick()
                             f = Filho(Of FichaSinistrado)(p)
                             Assert.Equal("Paulo Reis", f.txNome.Text)
                             Assert.Equal("Contacto de Paulo Reis", Linhas(f.dgContactos)(0)("nome"))
@@ -359,17 +342,17 @@ Public Class Intervenientes
                                 {p.miContactosEntidades, "entidadesContactos"}, {p.miContactosCredores, "credoresContactos"},
                                 {p.miContactosSinistrados, "sinistradosContactos"}, {p.miContactosCompanhias, "companhiasContactos"}}
                             For Each m As KeyValuePair(Of MenuItem, String) In menus
-                                Dim lt As seguros.Lista = Lista(p, m.Key)
+                                Dim lt As seguros.Lista = AbrirLista(p, m.Key)
                                 Assert.Equal(Valor("SELECT COUNT(*) FROM " & m.Value), CStr(lt.lvLista.Items.Count))
                                 Assert.False(lt.btApagar.Enabled)
                             Next
-                            Lista(p, p.miContactosEntidades, "SF|3").btPropriedades.PerformClick()
+                            AbrirLista(p, p.miContactosEntidades, "SF|3").btPropriedades.PerformClick()
                             Assert.Equal("3", Filho(Of FichaEntidade)(p).pIDEntidade)
-                            Lista(p, p.miContactosCompanhias, "SF|ATL").btPropriedades.PerformClick()
+                            AbrirLista(p, p.miContactosCompanhias, "SF|ATL").btPropriedades.PerformClick()
                             Assert.Equal("Atlântico Companhia de Seguros, S.A.", Filho(Of FichaCompanhia)(p).txNome.Text)
 
                             ' "Deste tomador quero ver > Contactos" from the tomadores list.
-                            Lista(p, p.menuEntidades, "SF|3").miContactos.PerformClick()
+                            AbrirLista(p, p.menuEntidades, "SF|3").miContactos.PerformClick()
                             Application.DoEvents()
                             Dim lc As seguros.Lista = CType(p.ActiveMdiChild, seguros.Lista)
                             Assert.Equal(seguros.JanelasTipos.ContactosEntidades, lc.pJanela)
@@ -386,7 +369,7 @@ Public Class Intervenientes
     Public Sub J13_CadastroCompletoComTotaisESeccoes()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Lista(p, p.menuEntidades, "SF|1").miCadastro.PerformClick()
+                            AbrirLista(p, p.menuEntidades, "SF|1").miCadastro.PerformClick()
                             Dim c As seguros.Cadastro = Filho(Of seguros.Cadastro)(p)
                             Assert.Equal("1    João Manuel Silva", c.txTomador.Text)
                             Assert.True(c.plConta.Visible)
@@ -486,7 +469,7 @@ Public Class Intervenientes
         IO.Directory.CreateDirectory(nova)
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Dim lt As seguros.Lista = Lista(p, p.menuAgentes)
+                            Dim lt As seguros.Lista = AbrirLista(p, p.menuAgentes)
                             lt.lvLista.Items(0).Selected = True
                             lt.btPropriedades.PerformClick()
                             Dim f As FichaAgente = Filho(Of FichaAgente)(p)
@@ -514,7 +497,7 @@ Public Class Intervenientes
     Public Sub J15_CompanhiaComContactos()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Lista(p, p.menuCompanhias, "SF|ATL").btPropriedades.PerformClick()
+                            AbrirLista(p, p.menuCompanhias, "SF|ATL").btPropriedades.PerformClick()
                             Dim f As FichaCompanhia = Filho(Of FichaCompanhia)(p)
                             Assert.Equal("Paula Mendes", Linhas(f.dgContactos)(0)("nome"))
                             Linha(f.dgContactos, "IDContacto", "2", "nome", "Pedro Lima")
@@ -537,7 +520,7 @@ Public Class Intervenientes
     Public Sub J16_RamoComCaracteristicas()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Dim lt As seguros.Lista = Lista(p, p.menuRamos)
+                            Dim lt As seguros.Lista = AbrirLista(p, p.menuRamos)
                             lt.btNovo.PerformClick()
                             Dim f As FichaRamo = Filho(Of FichaRamo)(p)
                             Procurar(f.cbCompanhia, "Horiz")
@@ -580,7 +563,7 @@ Public Class Intervenientes
     Public Sub J17_RamoCopiadoDuplicadoERenumerado()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
-                            Dim lt As seguros.Lista = Lista(p, p.menuRamos, "SF|ATL|MRH")
+                            Dim lt As seguros.Lista = AbrirLista(p, p.menuRamos, "SF|ATL|MRH")
                             lt.btPropriedades.PerformClick()
                             Dim f As FichaRamo = Filho(Of FichaRamo)(p)
                             Dim passos As New Queue(Of Action(Of seguros.Apoio.MudarRamo))

@@ -52,10 +52,7 @@ Public Class Producao
     ' Selects the list row whose keys read ids ("agente|companhia|ramo|número") and clicks
     ' Propriedades.
     Friend Shared Sub Abrir(ByVal lt As seguros.Lista, ByVal ids As String)
-        lt.lvLista.SelectedItems.Clear()
-        For Each it As ListViewElemento In lt.lvLista.Items
-            If it.pIDs IsNot Nothing AndAlso CStr(it.pIDs.pIDs) = ids Then it.Selected = True
-        Next
+        Seleccionar(lt.lvLista, ids)
         If lt.lvLista.SelectedItems.Count = 0 Then Throw New Exception("sem " & ids & " em " & lt.Text)
         lt.btPropriedades.PerformClick()
         Application.DoEvents()

@@ -121,6 +121,25 @@ Public Module Programa
         Next
     End Sub
 
+    ' Selects the rows of a list whose keys are among ids, as the user's clicks do; the others are
+    ' left unselected.
+    Public Sub Seleccionar(ByVal lista As ListView, ByVal ParamArray ids() As String)
+        For Each it As ListViewItem In lista.Items
+            Dim chave As Object = CType(it, seguros.Quaritix.ListViewElemento).pIDs
+            it.Selected = chave IsNot Nothing AndAlso ids.Contains(CStr(CallByName(chave, "pIDs", CallType.Get)))
+        Next
+    End Sub
+
+    ' Opens a list through its menu (a list already open is brought forward and refreshed) and,
+    ' when keys are given, selects those rows.
+    Public Function AbrirLista(ByVal p As seguros.Principal, ByVal menu As MenuItem, ByVal ParamArray ids() As String) As seguros.Lista
+        menu.PerformClick()
+        Application.DoEvents()
+        Dim lt As seguros.Lista = CType(p.ActiveMdiChild, seguros.Lista)
+        If ids.Length > 0 Then Seleccionar(lt.lvLista, ids)
+        Return lt
+    End Function
+
     ' Every text shown in a form and its children.
     Public Function Textos(ByVal c As Control) As List(Of String)
         Dim l As New List(Of String)

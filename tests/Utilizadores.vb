@@ -54,7 +54,7 @@ Public Class Utilizadores
                             lido.Add(Linha("NOVO"))
 
                             lt.btActualizar.PerformClick()
-                            Seleccionar(lt, "NOVO")
+                            Seleccionar(lt.lvLista, "NOVO")
                             lt.btApagar.PerformClick()
                             lido.Add(Linha("NOVO"))
                         End Sub, erros, resposta:=DialogResult.Yes)
@@ -234,17 +234,10 @@ Public Class Utilizadores
         Return String.Join(",", lista.CheckedItems.Cast(Of seguros.Quaritix.ListaElemento).Select(Function(e) CStr(e.pValor1)))
     End Function
 
-    ' Selects the list's row of that record alone.
-    Private Shared Sub Seleccionar(ByVal lt As seguros.Lista, ByVal id As String)
-        For Each it As ListViewItem In lt.lvLista.Items
-            it.Selected = (CStr(CType(it, seguros.Quaritix.ListViewElemento).pIDs.pIDs) = id)
-        Next
-    End Sub
-
     ' Refreshes the list and opens the record's card with Propriedades.
     Private Shared Sub Abrir(ByVal lt As seguros.Lista, ByVal id As String)
         lt.btActualizar.PerformClick()
-        Seleccionar(lt, id)
+        Seleccionar(lt.lvLista, id)
         lt.btPropriedades.PerformClick()
     End Sub
 
