@@ -296,7 +296,7 @@ Public Class FiltrosAgenda
     End Sub
 
     ' J52, J53: "Incluir na agenda" and "Retirar da agenda" switch the schedule; Apagar asks first
-    ' (No keeps the filter) and warns when the filter is a system one.
+    ' (No keeps the filter), warns when the filter is a system one and takes the filter's lines.
     <Fact>
     Public Sub AgendarEApagarFiltro()
         Dim erros As New List(Of String), avisos As New List(Of String), textos As New List(Of String)
@@ -310,6 +310,7 @@ Public Class FiltrosAgenda
                             Menu(p, "Prémios baratos", p.miApagar)
                             ficouComNao = No(p, "Prémios baratos") IsNot Nothing
                         End Sub, avisos, resposta:=DialogResult.No)
+        Dim linhas As Object = Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM filtrosConteudo c INNER JOIN filtros f ON c.IDFiltro = f.IDFiltro WHERE f.nome IN ('Prémios baratos', 'Prémios não arquivados')")
         Programa.Sessao(Sub(p)
                             Menu(p, "Prémios baratos", p.miApagar)
                             apagado = No(p, "Prémios baratos") Is Nothing
@@ -324,6 +325,9 @@ Public Class FiltrosAgenda
         Assert.True(ficouComNao)
         Assert.True(apagado)
         Assert.True(sistemaApagado)
+        ' The deleted filters' lines went with them.
+        Assert.True(CInt(linhas) > 1)
+        Assert.Equal(0, CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM filtrosConteudo WHERE IDFiltro NOT IN (SELECT IDFiltro FROM filtros)")))
         Assert.Equal({"Quer mesmo apagar o filtro ""Prémios baratos""?", _
                       "Quer mesmo apagar o filtro ""Prémios não arquivados""? É um filtro de sistema"}, erros)
     End Sub

@@ -407,14 +407,14 @@ Public Class Intervenientes
         Programa.Sessao(Sub(p)
                             p.MenuCadastro.PerformClick()
                             Dim c As seguros.Cadastro = Filho(Of seguros.Cadastro)(p)
-                            c.cbTomador.Text = "Santos"
+                            c.cbTomador.Text = "Padaria"
                             Tecla(c.cbTomador, Keys.F2)
                             Assert.Equal(1, c.cbTomador.Items.Count)
                             c.cbTomador.SelectedIndex = 0
                             Tecla(c.cbTomador, Keys.Enter)
-                            Assert.StartsWith("2    Maria Teresa Santos", c.txTomador.Text)
+                            Assert.StartsWith("3    Padaria Central, Lda.", c.txTomador.Text)
                             Dim no As Func(Of String, TreeNode) = Function(t) Todos(c.tvSeccoes.Nodes).First(Function(n) n.FullPath = t)
-                            Dim apolice As String = Valor("SELECT IDApolice FROM apolices WHERE IDEntidade = '2'")
+                            Dim apolice As String = Valor("SELECT IDApolice FROM apolices WHERE IDEntidade = '3'")
 
                             ' Related list of the selected policy.
                             c.tvSeccoes.SelectedNode = no("Contratos\Apólices")
@@ -426,7 +426,7 @@ Public Class Intervenientes
 
                             c.BringToFront()
                             c.tvSeccoes.SelectedNode = no("Recibos\Prémios")
-                            Dim recibo As String = Valor("SELECT IDRecibo FROM recibos WHERE IDEntidade = '2'")
+                            Dim recibo As String = Valor("SELECT IDRecibo FROM recibos WHERE IDEntidade = '3'")
                             c.txTextoProcura.Text = recibo
                             Tecla(c.txTextoProcura, Keys.Enter)
                             Assert.Equal(recibo, CType(CType(c.lvLista.SelectedItems(0), seguros.Quaritix.ListViewElemento).pIDs, IDsPremios).pIDPremio)
@@ -457,7 +457,7 @@ Public Class Intervenientes
                             Assert.True(c.plConta.Visible)
                             Assert.Equal(0.0, CDbl(c.txPremios.Text))
                         End Sub, erros, resposta:=DialogResult.Yes)
-        Assert.Equal("0", Valor("SELECT COUNT(*) FROM recibos WHERE IDEntidade = '2'"))
+        Assert.Equal("0", Valor("SELECT COUNT(*) FROM recibos WHERE IDEntidade = '3'"))
     End Sub
 
     '---------------------------------------------------------------------------------------------

@@ -297,19 +297,28 @@ Public Class ListasFerramentas
     End Sub
 
     ' J48: Apagar deletes the selected records after a confirmation, one DELETE each (built by the
-    ' record's IDs, a procedure for collaborators), each one audited; a record already gone is
-    ' counted and reported; No deletes nothing; contact lists cannot delete.
+    ' record's IDs, a procedure for collaborators), each one audited; a record that another names
+    ' is refused with the program's message and keeps its own rows, one deleted takes its contacts
+    ' and documents with it; a record already gone is counted and reported; No deletes nothing;
+    ' contact lists cannot delete.
     <Fact>
     Public Sub ApagarRegistosSeleccionados()
         Dim erros As New List(Of String), perguntas As New List(Of String)
         Dim tomadores, colaboradores, auditoria, tomadoresComNao As List(Of String), contactosApagam As Boolean
         ' Set up as the collaborator card (J57) saves it: the administrator logs his actions, and
-        ' there is a second collaborator to delete.
+        ' there is a second collaborator to delete; a tomador with only a contact and a document,
+        ' and a sinistrado that no claim notice names.
         Bd.Executar(Programa.BaseTestes, "UPDATE colaboradores SET registarAccoes = 1 WHERE IDColaborador = 'ADM'")
         Bd.Executar(Programa.BaseTestes, "INSERT INTO colaboradores (IDColaborador, nome, activo, administrador, registarAccoes) VALUES ('TST', 'Colaborador de teste', 1, 0, 0)")
+        Bd.Executar(Programa.BaseTestes, "INSERT INTO entidades (IDAgente, IDEntidade, nome) VALUES ('SF', '5', 'Tomador sem contratos')")
+        Bd.Executar(Programa.BaseTestes, "INSERT INTO entidadesContactos (IDAgente, IDEntidade, IDContacto, nome) VALUES ('SF', '5', '1', 'Contacto')")
+        Bd.Executar(Programa.BaseTestes, "INSERT INTO entidadesDocumentos (IDAgente, IDEntidade, IDDocumento, nome) VALUES ('SF', '5', '1', 'Documento')")
+        Bd.Executar(Programa.BaseTestes, "INSERT INTO sinistrados (IDAgente, IDSinistrado, nome) VALUES ('SF', '3', 'Sinistrado sem participações')")
         Programa.Sessao(Sub(p)
                             p.menuEntidades.PerformClick()
-                            Seleccionar(Lista(p).lvLista, "Carlos Alberto Ferreira", "Padaria Central, Lda.")
+                            Seleccionar(Lista(p).lvLista, "Padaria Central, Lda.")
+                            Lista(p).btApagar.PerformClick()
+                            Seleccionar(Lista(p).lvLista, "Tomador sem contratos")
                             Lista(p).btApagar.PerformClick()
                             tomadores = Coluna(Lista(p).lvLista, 0)
                             p.menuColaboradores.PerformClick()
@@ -323,9 +332,9 @@ Public Class ListasFerramentas
                             p.tvFiltros.SelectedNode = p.tvFiltros.Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "Sinistrados por nome")
                             p.miAbrirNovaJanela.PerformClick()
                             Dim segunda As seguros.Lista = Lista(p)
-                            Seleccionar(primeira.lvLista, "Rui Pedro Costa")
+                            Seleccionar(primeira.lvLista, "Sinistrado sem participações")
                             primeira.btApagar.PerformClick()
-                            Seleccionar(segunda.lvLista, "Rui Pedro Costa")
+                            Seleccionar(segunda.lvLista, "Sinistrado sem participações")
                             segunda.btApagar.PerformClick()
                             p.miAuditoria.PerformClick()
                             auditoria = Linhas(Lista(p).lvLista)
@@ -339,14 +348,20 @@ Public Class ListasFerramentas
                             tomadoresComNao = Coluna(Lista(p).lvLista, 0)
                         End Sub, erros, resposta:=DialogResult.No)
 
-        Assert.Equal({"Quer mesmo apagar 2 registos?", "Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", _
-                      "Erro: 1 registos não foram apagados | Podem não existirem | Ver detalhe | Fechar"}, perguntas)
-        Assert.Equal({"João Manuel Silva", "Maria Teresa Santos"}, tomadores)
+        Assert.Equal(7, perguntas.Count)
+        Assert.StartsWith("Erro: Operação cancelada.Poderá existir conflito com outras secções. | Cannot delete or update a parent row", perguntas(1))
+        Assert.Equal({"Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", "Quer mesmo apagar 1 registos?", _
+                      "Erro: 1 registos não foram apagados | Podem não existirem | Ver detalhe | Fechar"}, perguntas.Where(Function(t, i) i <> 1))
+        Dim todos As String() = {"Carlos Alberto Ferreira", "João Manuel Silva", "Maria Teresa Santos", "Padaria Central, Lda."}
+        Assert.Equal(todos, tomadores)
+        Dim conta As Func(Of String, Integer) = Function(tabela) CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM " & tabela))
+        Assert.Equal({1, 1, 0, 0}, {conta("apolices WHERE IDEntidade = '3'"), conta("entidadesContactos WHERE IDEntidade = '3'"), _
+                                    conta("entidadesContactos WHERE IDEntidade = '5'"), conta("entidadesDocumentos WHERE IDEntidade = '5'")})
         Assert.Equal({"Administrador"}, colaboradores)
         Assert.Equal(5, auditoria.Count)
         Assert.False(contactosApagam)
         Assert.Equal({"Quer mesmo apagar 1 registos?"}, erros)
-        Assert.Equal({"João Manuel Silva", "Maria Teresa Santos"}, tomadoresComNao)
+        Assert.Equal(todos, tomadoresComNao)
     End Sub
 
 End Class

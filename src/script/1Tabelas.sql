@@ -1199,3 +1199,75 @@ CREATE TABLE sinistrosTipos (
     nome nvarchar(100) NULL,
     CONSTRAINT PK_sinistrosTipos PRIMARY KEY (IDTipoSinistro)
 )
+
+-- Foreign keys. Rows that belong to one record alone (contacts, documents, certificates, a
+-- rescission, approval or rejection, a filter's lines, an import model's fields, a statement's
+-- lines, a claim notice's injured parties, group memberships) go with it: the program deletes only
+-- the record itself (Funcoes.apagaRegistoGeral, principal.5.vb). A record that another names (an
+-- agent, a company, a ramo, a party, a policy or proposal, a receipt, a cash entry) can't be
+-- deleted while it is named, and BD.Consultar shows the server's refusal as the program's message.
+-- The keys that ramos_alterarCod and apolices_alterarCod change follow the ramo and the policy
+-- (ON UPDATE CASCADE).
+ALTER TABLE companhias ADD CONSTRAINT FK_companhias_agentes FOREIGN KEY (IDAgente) REFERENCES agentes (IDAgente)
+ALTER TABLE entidades ADD CONSTRAINT FK_entidades_agentes FOREIGN KEY (IDAgente) REFERENCES agentes (IDAgente)
+ALTER TABLE credores ADD CONSTRAINT FK_credores_agentes FOREIGN KEY (IDAgente) REFERENCES agentes (IDAgente)
+ALTER TABLE sinistrados ADD CONSTRAINT FK_sinistrados_agentes FOREIGN KEY (IDAgente) REFERENCES agentes (IDAgente)
+ALTER TABLE ramos ADD CONSTRAINT FK_ramos_companhias FOREIGN KEY (IDAgente, IDCompanhia) REFERENCES companhias (IDAgente, IDCompanhia)
+ALTER TABLE caixa ADD CONSTRAINT FK_caixa_companhias FOREIGN KEY (IDAgente, IDCompanhia) REFERENCES companhias (IDAgente, IDCompanhia)
+ALTER TABLE prestacao ADD CONSTRAINT FK_prestacao_companhias FOREIGN KEY (IDAgente, IDCompanhia) REFERENCES companhias (IDAgente, IDCompanhia)
+ALTER TABLE recibosCompanhias ADD CONSTRAINT FK_recibosCompanhias_companhias FOREIGN KEY (IDAgente, IDCompanhia) REFERENCES companhias (IDAgente, IDCompanhia)
+ALTER TABLE propostas ADD CONSTRAINT FK_propostas_ramos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo) REFERENCES ramos (IDAgente, IDCompanhia, IDRamo) ON UPDATE CASCADE
+ALTER TABLE propostas ADD CONSTRAINT FK_propostas_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE propostas ADD CONSTRAINT FK_propostas_entidades_segurados FOREIGN KEY (IDAgente, IDSegurado) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE propostas ADD CONSTRAINT FK_propostas_credores FOREIGN KEY (IDAgente, IDCredor) REFERENCES credores (IDAgente, IDCredor)
+ALTER TABLE apolices ADD CONSTRAINT FK_apolices_ramos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo) REFERENCES ramos (IDAgente, IDCompanhia, IDRamo) ON UPDATE CASCADE
+ALTER TABLE apolices ADD CONSTRAINT FK_apolices_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE apolices ADD CONSTRAINT FK_apolices_entidades_segurados FOREIGN KEY (IDAgente, IDSegurado) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE apolices ADD CONSTRAINT FK_apolices_credores FOREIGN KEY (IDAgente, IDCredor) REFERENCES credores (IDAgente, IDCredor)
+ALTER TABLE recibos ADD CONSTRAINT FK_recibos_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON UPDATE CASCADE
+ALTER TABLE recibos ADD CONSTRAINT FK_recibos_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE recibosCobrancas ADD CONSTRAINT FK_recibosCobrancas_recibos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) REFERENCES recibos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) ON UPDATE CASCADE
+ALTER TABLE recibosDevolucoes ADD CONSTRAINT FK_recibosDevolucoes_recibos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) REFERENCES recibos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) ON UPDATE CASCADE
+ALTER TABLE recibosDocumentos ADD CONSTRAINT FK_recibosDocumentos_recibos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) REFERENCES recibos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE recibosPrestacao ADD CONSTRAINT FK_recibosPrestacao_recibos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) REFERENCES recibos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo) ON UPDATE CASCADE
+ALTER TABLE recibosPrestacao ADD CONSTRAINT FK_recibosPrestacao_prestacao FOREIGN KEY (IDAgente, IDCompanhia, IDPrestacao, directos) REFERENCES prestacao (IDAgente, IDCompanhia, IDPrestacao, directos) ON DELETE CASCADE
+ALTER TABLE estornos ADD CONSTRAINT FK_estornos_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON UPDATE CASCADE
+ALTER TABLE estornos ADD CONSTRAINT FK_estornos_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE estornosCobrancas ADD CONSTRAINT FK_estornosCobrancas_estornos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) REFERENCES estornos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) ON UPDATE CASCADE
+ALTER TABLE estornosDevolucoes ADD CONSTRAINT FK_estornosDevolucoes_estornos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) REFERENCES estornos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) ON UPDATE CASCADE
+ALTER TABLE estornosDocumentos ADD CONSTRAINT FK_estornosDocumentos_estornos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) REFERENCES estornos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE estornosPrestacao ADD CONSTRAINT FK_estornosPrestacao_estornos FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) REFERENCES estornos (IDAgente, IDCompanhia, IDRamo, IDApolice, IDEstorno) ON UPDATE CASCADE
+ALTER TABLE estornosPrestacao ADD CONSTRAINT FK_estornosPrestacao_prestacao FOREIGN KEY (IDAgente, IDCompanhia, IDPrestacao, directos) REFERENCES prestacao (IDAgente, IDCompanhia, IDPrestacao, directos) ON DELETE CASCADE
+ALTER TABLE sinistros ADD CONSTRAINT FK_sinistros_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON UPDATE CASCADE
+ALTER TABLE sinistros ADD CONSTRAINT FK_sinistros_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE sinistrosCobrancas ADD CONSTRAINT FK_sinistrosCobrancas_sinistros FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) REFERENCES sinistros (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) ON UPDATE CASCADE
+ALTER TABLE sinistrosDevolucoes ADD CONSTRAINT FK_sinistrosDevolucoes_sinistros FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) REFERENCES sinistros (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) ON UPDATE CASCADE
+ALTER TABLE sinistrosDocumentos ADD CONSTRAINT FK_sinistrosDocumentos_sinistros FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) REFERENCES sinistros (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE sinistrosPrestacao ADD CONSTRAINT FK_sinistrosPrestacao_sinistros FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) REFERENCES sinistros (IDAgente, IDCompanhia, IDRamo, IDApolice, IDSinistro) ON UPDATE CASCADE
+ALTER TABLE sinistrosPrestacao ADD CONSTRAINT FK_sinistrosPrestacao_prestacao FOREIGN KEY (IDAgente, IDCompanhia, IDPrestacao, directos) REFERENCES prestacao (IDAgente, IDCompanhia, IDPrestacao, directos) ON DELETE CASCADE
+ALTER TABLE participacoes ADD CONSTRAINT FK_participacoes_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON UPDATE CASCADE
+ALTER TABLE participacoes ADD CONSTRAINT FK_participacoes_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade)
+ALTER TABLE participacoes_sinistrados ADD CONSTRAINT FK_participacoes_sinistrados_participacoes FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDParticipacao) REFERENCES participacoes (IDAgente, IDCompanhia, IDRamo, IDApolice, IDParticipacao) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE participacoes_sinistrados ADD CONSTRAINT FK_participacoes_sinistrados_sinistrados FOREIGN KEY (IDAgente, IDSinistrado) REFERENCES sinistrados (IDAgente, IDSinistrado)
+ALTER TABLE participacoesDocumentos ADD CONSTRAINT FK_participacoesDocumentos_participacoes FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDParticipacao) REFERENCES participacoes (IDAgente, IDCompanhia, IDRamo, IDApolice, IDParticipacao) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE caixaPrestacao ADD CONSTRAINT FK_caixaPrestacao_caixa FOREIGN KEY (IDAgente, IDCompanhia, IDCaixa) REFERENCES caixa (IDAgente, IDCompanhia, IDCaixa)
+ALTER TABLE caixaPrestacao ADD CONSTRAINT FK_caixaPrestacao_prestacao FOREIGN KEY (IDAgente, IDCompanhia, IDPrestacao, directos) REFERENCES prestacao (IDAgente, IDCompanhia, IDPrestacao, directos) ON DELETE CASCADE
+ALTER TABLE caixaDocumentos ADD CONSTRAINT FK_caixaDocumentos_caixa FOREIGN KEY (IDAgente, IDCompanhia, IDCaixa) REFERENCES caixa (IDAgente, IDCompanhia, IDCaixa) ON DELETE CASCADE
+ALTER TABLE apolicesCertificados ADD CONSTRAINT FK_apolicesCertificados_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE apolicesDocumentos ADD CONSTRAINT FK_apolicesDocumentos_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE apolicesRescisoes ADD CONSTRAINT FK_apolicesRescisoes_apolices FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDApolice) REFERENCES apolices (IDAgente, IDCompanhia, IDRamo, IDApolice) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE propostasCertificados ADD CONSTRAINT FK_propostasCertificados_propostas FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDProposta) REFERENCES propostas (IDAgente, IDCompanhia, IDRamo, IDProposta) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE propostasDocumentos ADD CONSTRAINT FK_propostasDocumentos_propostas FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDProposta) REFERENCES propostas (IDAgente, IDCompanhia, IDRamo, IDProposta) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE propostasAprovacoes ADD CONSTRAINT FK_propostasAprovacoes_propostas FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDProposta) REFERENCES propostas (IDAgente, IDCompanhia, IDRamo, IDProposta) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE propostasReprovacoes ADD CONSTRAINT FK_propostasReprovacoes_propostas FOREIGN KEY (IDAgente, IDCompanhia, IDRamo, IDProposta) REFERENCES propostas (IDAgente, IDCompanhia, IDRamo, IDProposta) ON DELETE CASCADE ON UPDATE CASCADE
+ALTER TABLE companhiasContactos ADD CONSTRAINT FK_companhiasContactos_companhias FOREIGN KEY (IDAgente, IDCompanhia) REFERENCES companhias (IDAgente, IDCompanhia) ON DELETE CASCADE
+ALTER TABLE entidadesContactos ADD CONSTRAINT FK_entidadesContactos_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade) ON DELETE CASCADE
+ALTER TABLE entidadesDocumentos ADD CONSTRAINT FK_entidadesDocumentos_entidades FOREIGN KEY (IDAgente, IDEntidade) REFERENCES entidades (IDAgente, IDEntidade) ON DELETE CASCADE
+ALTER TABLE credoresContactos ADD CONSTRAINT FK_credoresContactos_credores FOREIGN KEY (IDAgente, IDCredor) REFERENCES credores (IDAgente, IDCredor) ON DELETE CASCADE
+ALTER TABLE credoresDocumentos ADD CONSTRAINT FK_credoresDocumentos_credores FOREIGN KEY (IDAgente, IDCredor) REFERENCES credores (IDAgente, IDCredor) ON DELETE CASCADE
+ALTER TABLE sinistradosContactos ADD CONSTRAINT FK_sinistradosContactos_sinistrados FOREIGN KEY (IDAgente, IDSinistrado) REFERENCES sinistrados (IDAgente, IDSinistrado) ON DELETE CASCADE
+ALTER TABLE SinistradosDocumentos ADD CONSTRAINT FK_SinistradosDocumentos_sinistrados FOREIGN KEY (IDAgente, IDSinistrado) REFERENCES sinistrados (IDAgente, IDSinistrado) ON DELETE CASCADE
+ALTER TABLE colaboradoresGrupos ADD CONSTRAINT FK_colaboradoresGrupos_colaboradores FOREIGN KEY (IDColaborador) REFERENCES colaboradores (IDColaborador) ON DELETE CASCADE
+ALTER TABLE colaboradoresGrupos ADD CONSTRAINT FK_colaboradoresGrupos_grupos FOREIGN KEY (IDGrupo) REFERENCES grupos (IDGrupo) ON DELETE CASCADE
+ALTER TABLE filtrosConteudo ADD CONSTRAINT FK_filtrosConteudo_filtros FOREIGN KEY (IDFiltro) REFERENCES filtros (IDFiltro) ON DELETE CASCADE
+ALTER TABLE modelosImportacaoCampos ADD CONSTRAINT FK_modelosImportacaoCampos_modelosImportacao FOREIGN KEY (IDModeloImportacao) REFERENCES modelosImportacao (IDModeloImportacao) ON DELETE CASCADE

@@ -1,11 +1,12 @@
 -- prestacaoInsert: creates a statement of account (fichas/FichaPrestacao.vb gravar in add mode,
--- ExecuteNonQuery with pMostraRegistosAfectos: the header insert, last, reports 1 row). The
+-- ExecuteNonQuery with pMostraRegistosAfectos: the last statement reports 1 row). The
 -- number is the next one for the agent, company and kind (@Pdirectos), whatever the form
 -- proposed, and goes back in @PIDPrestacao (the form warns when it differs). Every document
 -- that prestacaoNova listed (premium receipts, refunds, claim receipts, cash entries waiting for
 -- the next statement) gets its link row to the new statement and is archived ("Os recibos serão
--- arquivados"). The link rows are written one at a time from variables: the triggers on the
--- *Prestacao tables update the document tables, which one statement may not also read.
+-- arquivados"); the header is written first, as the link rows name it. The link rows are
+-- written one at a time from variables: the triggers on the *Prestacao tables update the
+-- document tables, which one statement may not also read.
 CREATE PROCEDURE prestacaoInsert
     @PIDAgente nvarchar(20),
     @PIDCompanhia nvarchar(20),
@@ -30,6 +31,12 @@ BEGIN
 
     SELECT @PIDPrestacao = ISNULL(MAX(IDPrestacao), 0) + 1 FROM prestacao
     WHERE IDAgente = @PIDAgente AND IDCompanhia = @PIDCompanhia AND directos = @Pdirectos
+
+    INSERT INTO prestacao (IDAgente, IDCompanhia, IDPrestacao, directos, dtCriacao, impSeloReter, impSeloDevolver,
+        observacoes, campo1, campo2, campo3, IDColaborador, utilizador, dtAlteracao)
+    VALUES (@PIDAgente, @PIDCompanhia, @PIDPrestacao, @Pdirectos, @PdtCriacao, ISNULL(@PimpostoSeloReter, 0),
+        ISNULL(@PimpostoSeloDevolver, 0), @Pobservacoes, @Pcampo1, @Pcampo2, @Pcampo3, @PIDColaborador,
+        @Putilizador, @PdtAlteracao)
 
     SELECT @vRamo = MIN(recibos.IDRamo)
     FROM recibos
@@ -200,10 +207,4 @@ BEGIN
             AND ISNULL(caixa.directo, 0) = @Pdirectos AND caixa.prestacao = 1 AND ISNULL(caixa.arquivado, 0) = 0
             AND caixaPrestacao.IDCaixa IS NULL
     END
-
-    INSERT INTO prestacao (IDAgente, IDCompanhia, IDPrestacao, directos, dtCriacao, impSeloReter, impSeloDevolver,
-        observacoes, campo1, campo2, campo3, IDColaborador, utilizador, dtAlteracao)
-    VALUES (@PIDAgente, @PIDCompanhia, @PIDPrestacao, @Pdirectos, @PdtCriacao, ISNULL(@PimpostoSeloReter, 0),
-        ISNULL(@PimpostoSeloDevolver, 0), @Pobservacoes, @Pcampo1, @Pcampo2, @Pcampo3, @PIDColaborador,
-        @Putilizador, @PdtAlteracao)
 END

@@ -204,6 +204,7 @@ Public Class Sessao
                 Case 1008 : numero = 3701
                 Case 1049 : numero = 911
                 Case 1305 : numero = 2812
+                Case 1451, 1452 : numero = 547
             End Select
         End If
         ErroSql(numero, ex.Message)

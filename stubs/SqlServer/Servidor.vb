@@ -25,6 +25,8 @@
 '   An IDENTITY column becomes AUTO_INCREMENT (with a KEY of its own when the primary key does not
 '   start with it). DEFAULT (getdate()) becomes DEFAULT (NOW(3)), DEFAULT ((0)) DEFAULT 0.
 '   ALTER TABLE t [WITH NOCHECK] ADD <column or constraint>, ... | ADD CONSTRAINT d DEFAULT (x) FOR c |
+'   ADD CONSTRAINT f FOREIGN KEY (c1, ...) REFERENCES u (c1, ...) [ON DELETE CASCADE] [ON UPDATE CASCADE]
+'   (InnoDB; a refused delete or insert is error 547, and a cascade fires no trigger) |
 '   ALTER COLUMN c type; CREATE [UNIQUE] [NONCLUSTERED] INDEX i ON t (c, ...); DROP TABLE/VIEW/PROC.
 '   SET IDENTITY_INSERT t ON|OFF, SET NOCOUNT and the other SET options are dropped (MariaDB
 '   takes explicit values for an AUTO_INCREMENT column anyway).
