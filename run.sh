@@ -3,7 +3,8 @@
 # SQL Server stand-in of stubs/SqlServer), then:
 #   bash run.sh test    runs the tests (xunit under Mono and Xvfb) and prints "N passed, N failed";
 #                       arguments after "test" go to the xunit runner (e.g. -class seguros.Tests.BaseDados)
-#   bash run.sh start   starts the program (under Xvfb when there is no display)
+#   bash run.sh start   starts the program (under Xvfb when there is no display; help opens in xchm
+#                       when it is installed)
 # Setting: SA_PASSWORD, the password the "sa" login gets when it is first created (default: the one
 # the server wizard offers for a quick demonstration database).
 set -euo pipefail
@@ -64,6 +65,8 @@ case "${1:-}" in
             export DISPLAY=:90
             sleep 1
         fi
+        # Ajuda > Tópicos: Mono's Help.ShowHelp runs $MONO_HELP_VIEWER with the help file.
+        if [ -z "${MONO_HELP_VIEWER:-}" ] && command -v xchm >/dev/null; then export MONO_HELP_VIEWER=xchm; fi
         cd src/bin/Debug/net48
         exec mono seguros.exe
         ;;

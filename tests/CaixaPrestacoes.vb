@@ -97,7 +97,8 @@ Public Class CaixaPrestacoes
     End Sub
 
     ' J34: Novo > Prestação de contas for Horizonte: the documents marked for the next statement,
-    ' the stamp duty, Confirmar (the documents go into statement 1 and are archived), "Recibo".
+    ' the stamp duty, Confirmar (the documents go into statement 1 and are archived), "Recibo" (in
+    ' the company receipt window already open).
     <Fact>
     Public Sub PrestacaoNova()
         Dim erros As New List(Of String)
@@ -116,8 +117,15 @@ Public Class CaixaPrestacoes
                             Assert.Equal({623.38D, 218.5D, 404.88D}, {CDec(f.lbTotalCom.Text), CDec(f.lbTotalMed.Text), CDec(f.lbLiquido.Text)})
                             f.btConfirmar.PerformClick()
                             Assert.Equal(seguros.ModoEdicao.Actualizar, f.pModo)
+                            ' A saved company receipt is open: "Recibo" turns that window into the new one.
+                            p.menuReciboCompanhia.PerformClick()
+                            Seleccionar(Janela(Of seguros.Lista)(p).lvLista, "SF||1")
+                            Janela(Of seguros.Lista)(p).btPropriedades.PerformClick()
+                            Dim aberto As seguros.fichas.ReciboCompanhia = Janela(Of seguros.fichas.ReciboCompanhia)(p)
+                            f.BringToFront()
                             f.btRecibo.PerformClick()
                             Dim r As seguros.fichas.ReciboCompanhia = Janela(Of seguros.fichas.ReciboCompanhia)(p)
+                            Assert.Same(aberto, r)
                             Assert.Equal("HOR", r.cbCompanhia.mValor1SeleccionadoStr)
                             Assert.Equal({67.5D, 2.38D}, {CDec(r.txIliquido.Text), CDec(r.txImpostoSelo.Text)})
                         End Sub, erros, resposta:=DialogResult.Yes)

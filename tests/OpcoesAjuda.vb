@@ -163,7 +163,7 @@ Public Class OpcoesAjuda
         Return If(IO.File.Exists(registo), IO.File.ReadAllLines(registo), New String() {})
     End Function
 
-    ' Title, version, copyright and description from the assembly.
+    ' Title, version, copyright and description from the assembly; the terms link.
     <Fact>
     Public Sub J75_Sobre()
         Dim erros As New List(Of String)
@@ -174,13 +174,18 @@ Public Class OpcoesAjuda
                                           If s Is Nothing OrElse Not s.Visible OrElse s.Tag IsNot Nothing Then Exit Sub
                                           s.Tag = "visto"
                                           textos.AddRange({s.Text, s.lbNome.Text, s.lbVersao.Text, s.lbCopyRigth.Text, s.lbDescricao.Text})
+                                          GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                              .Invoke(s.lkTermos, {New LinkLabelLinkClickedEventArgs(s.lkTermos.Links(0))})
                                           s.Close()
                                       End Sub)
                             p.menuSobre.PerformClick()
                         End Sub, erros)
         Assert.Equal({"Sobre Seguros", "Seguros", "Versão " & GetType(seguros.Principal).Assembly.GetName.Version.ToString, _
                       "Copyright © 2026", "Gestão de mediação de seguros"}, textos)
-        Assert.Empty(erros)
+        ' The terms file is beside the exe: Mono's shell execute finds it and tries to run it
+        ' (a missing file gives "Cannot find the specified file").
+        Assert.True(IO.File.Exists(Application.StartupPath & "/Condicoes.txt"))
+        Assert.Equal({"Access denied"}, erros)
     End Sub
 
     ' Mono 6.8's Help.ShowHelp(control, file), the Tópicos menu, runs the program named by
@@ -215,6 +220,7 @@ Public Class OpcoesAjuda
         Assert.Single(lidos)
         Assert.StartsWith(pasta, lidos(0))
         Assert.EndsWith(".chm", lidos(0))
+        Assert.True(IO.File.Exists(lidos(0)))
     End Sub
 
     ' The tips window: a tip at once and another on each tick of its 15 s clock, the hints the

@@ -297,25 +297,28 @@ Public Class Producao
     End Sub
 
     ' J25: the certificate lists of proposals and of policies (from the menu, and a policy's from
-    ' "Certificados" in the list's related records); Propriedades opens the card.
+    ' "Certificados" in the list's related records) name the proposal or policy and the
+    ' certificate; Propriedades opens the card.
     <Fact>
     Public Sub ListasDeCertificados()
         Programa.NovaBaseTestes()
         Dim erros As New List(Of String)
         Dim visto As New List(Of String)
+        ' The first two columns of the list's first row: the proposal or policy, and the certificate.
+        Dim colunas As Func(Of seguros.Lista, String) = Function(l) String.Join(";", l.lvLista.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(2).Select(Function(c) c.Text))
         Programa.Sessao(Sub(p)
                             Abrir(Lista(p, p.menuPropostasFicha), "SF|HOR|ATR|P-3003")
                             NovaLinha(Janela(Of seguros.fichas.FichaProposta)(p).dgCertificados, "IDCertificado", "C-3")
                             Clicar(Janela(Of seguros.fichas.FichaProposta)(p).btConfirmar)
                             Dim lt = Lista(p, p.miCertificadosPropostas)
-                            visto.Add(Ids(lt))
+                            visto.Add(Ids(lt) & "|" & colunas(lt))
                             Abrir(lt, "SF|HOR|ATR|P-3003")
                             visto.Add(p.ActiveMdiChild.GetType.Name & "|" & Janela(Of seguros.fichas.FichaProposta)(p).txIDProposta.Text)
                             Abrir(Lista(p, p.menuApolicesFicha), "SF|MUT|VID|VI-5001")
                             NovaLinha(Janela(Of seguros.fichas.FichaApolice)(p).dgCertificados, "IDCertificado", "C-5")
                             Clicar(Janela(Of seguros.fichas.FichaApolice)(p).btConfirmar)
                             lt = Lista(p, p.miCertificadosApolices)
-                            visto.Add(Ids(lt))
+                            visto.Add(Ids(lt) & "|" & colunas(lt))
                             Abrir(lt, "SF|MUT|VID|VI-5001")
                             visto.Add(p.ActiveMdiChild.GetType.Name & "|" & Janela(Of seguros.fichas.FichaApolice)(p).txIDApolice.Text)
                             lt = Lista(p, p.menuApolicesFicha)
@@ -325,7 +328,7 @@ Public Class Producao
                             visto.Add(CType(p.ActiveMdiChild, seguros.Lista).lbTitulo.Text & "|" & Ids(CType(p.ActiveMdiChild, seguros.Lista)))
                         End Sub, erros)
         Assert.Empty(erros)
-        Assert.Equal({"SF|HOR|ATR|P-3003", "FichaProposta|P-3003", "SF|MUT|VID|VI-5001", "FichaApolice|VI-5001", "Certificados de VI-5001   1 registo(s)|SF|MUT|VID|VI-5001"}, visto)
+        Assert.Equal({"SF|HOR|ATR|P-3003|P-3003;C-3", "FichaProposta|P-3003", "SF|MUT|VID|VI-5001|VI-5001;C-5", "FichaApolice|VI-5001", "Certificados de VI-5001   1 registo(s)|SF|MUT|VID|VI-5001"}, visto)
     End Sub
 
 End Class

@@ -126,10 +126,10 @@ Namespace ArmazemIDs
                     ' Runs after Show, and only when the load succeeded.
                     .mRefrescaCbIDRecibo()
                 End With
-                'Objecto verifica pela propriedade se esta malha está associada a uma ficha
-                If Not IDsAux Is Nothing Then IDsAux.pFicha = fmFicha
                 Apoio.Dicas.mTexto(JanelasTipos.FichaReciboCompanhia)
             End If
+            'Objecto verifica pela propriedade se esta malha está associada a uma ficha
+            If Not IDsAux Is Nothing Then IDsAux.pFicha = fmFicha
         End Sub
 #End Region
 

@@ -10,10 +10,6 @@
 -- A text starting with "?" is asked for when the filter runs; the initial filters ask nothing.
 -- "Restaurar filtros" (principal.5.vb) runs this file after DELETE FROM filtros WHERE sistema = 1.
 
--- lines of filters deleted before (filters are deleted from filtros only)
-DELETE FROM filtrosConteudo
-WHERE NOT EXISTS (SELECT IDFiltro FROM filtros WHERE filtros.IDFiltro = filtrosConteudo.IDFiltro)
-
 DECLARE @IDFiltro bigint
 
 -- ===== 1: Entidades (tomadores/segurados)
@@ -444,20 +440,24 @@ INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, 
 INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 9, 0, N'', 0, 0, 5)
 
 -- ===== 60: Certificados de propostas
--- Certificados por data de emissão (inicial): Dt.Emissão (descendente); Dt.Fim; Observações
+-- Certificados por data de emissão (inicial): Proposta; Certificado; Dt.Emissão (descendente); Dt.Fim; Observações
 INSERT INTO filtros (nome, janela, inicial, alarme, sistema) VALUES (N'Certificados por data de emissão', 60, 1, 0, 1)
 SELECT @IDFiltro = @@IDENTITY
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 5, 0, N'', 2, 0, 0)
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 6, 0, N'', 0, 0, 1)
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 7, 0, N'', 0, 0, 2)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 3, 0, N'', 0, 0, 0)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 4, 0, N'', 0, 0, 1)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 5, 0, N'', 2, 0, 2)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 6, 0, N'', 0, 0, 3)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 7, 0, N'', 0, 0, 4)
 
 -- ===== 61: Certificados de apólices
--- Certificados por data de emissão (inicial): Dt.Emissão (descendente); Dt.Fim; Observações
+-- Certificados por data de emissão (inicial): Apólice; Certificado; Dt.Emissão (descendente); Dt.Fim; Observações
 INSERT INTO filtros (nome, janela, inicial, alarme, sistema) VALUES (N'Certificados por data de emissão', 61, 1, 0, 1)
 SELECT @IDFiltro = @@IDENTITY
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 5, 0, N'', 2, 0, 0)
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 6, 0, N'', 0, 0, 1)
-INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 7, 0, N'', 0, 0, 2)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 3, 0, N'', 0, 0, 0)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 4, 0, N'', 0, 0, 1)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 5, 0, N'', 2, 0, 2)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 6, 0, N'', 0, 0, 3)
+INSERT INTO filtrosConteudo (IDFiltro, IDCampo, IDOperador, texto, IDOrdem, ou, importancia) VALUES (@IDFiltro, 7, 0, N'', 0, 0, 4)
 
 -- ===== 62: Sinistrados das participações
 -- Sinistrados por nome (inicial): Sinistrado - nome (ascendente); Descrição; Danos
