@@ -410,8 +410,7 @@ Public Class FiltrosAgenda
                                 intervalo = ag.pTimer.Interval
                                 relogio = ag.pTimer.Enabled
                                 Dim aviso As seguros.Apoio.AvisoAgenda = ag.pFormAviso
-                                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                                    .Invoke(aviso.lkFrase, {New LinkLabelLinkClickedEventArgs(aviso.lkFrase.Links(0))})
+                                Arranque.Invocar(aviso.lkFrase, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(aviso.lkFrase.Links(0)))
                                 agendaPelaFrase = Agenda(p) IsNot Nothing
                                 aviso.chContinuarAvisado.Checked = False
                                 aviso.chAgendaActiva.Checked = False

@@ -174,8 +174,7 @@ Public Class OpcoesAjuda
                                           If s Is Nothing OrElse Not s.Visible OrElse s.Tag IsNot Nothing Then Exit Sub
                                           s.Tag = "visto"
                                           textos.AddRange({s.Text, s.lbNome.Text, s.lbVersao.Text, s.lbCopyRigth.Text, s.lbDescricao.Text})
-                                          GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                                              .Invoke(s.lkTermos, {New LinkLabelLinkClickedEventArgs(s.lkTermos.Links(0))})
+                                          Arranque.Invocar(s.lkTermos, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(s.lkTermos.Links(0)))
                                           s.Close()
                                       End Sub)
                             p.menuSobre.PerformClick()
