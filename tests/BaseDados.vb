@@ -7,16 +7,20 @@ Public Class BaseDados
     <Fact>
     Public Sub AssistenteCriaBaseDeDemonstracao()
         Programa.Apagar(Programa.BaseDemo)
-        Dim avisos As List(Of String) = Programa.Assistente(Sub(s) s.rbDemoRapido.Checked = True)
-        Assert.Contains(avisos, Function(a) a.StartsWith("As definições do servidor foram actualizadas"))
-        Assert.DoesNotContain(avisos, Function(a) a.StartsWith("Erro"))
-        Dim rg As New seguros.recursos.RegistryLocal
-        rg.mAbrirChave(False)
-        Assert.Equal(Programa.BaseDemo, rg.mLerValor("BaseDadosBD"))
-        Assert.Equal("SA", rg.mLerValor("UtilizadorBD"))
-        Assert.Equal(Bd.PasswordSA, seguros.Funcoes.desencriptar(rg.mLerValor("PasswordBD")))
-        Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM entidades")) > 0)
-        Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM filtros WHERE sistema = 1 AND inicial = 1")) > 0)
+        Try
+            Dim avisos As List(Of String) = Programa.Assistente(Sub(s) s.rbDemoRapido.Checked = True)
+            Assert.Contains(avisos, Function(a) a.StartsWith("As definições do servidor foram actualizadas"))
+            Assert.DoesNotContain(avisos, Function(a) a.StartsWith("Erro"))
+            Dim rg As New seguros.recursos.RegistryLocal
+            rg.mAbrirChave(False)
+            Assert.Equal(Programa.BaseDemo, rg.mLerValor("BaseDadosBD"))
+            Assert.Equal("SA", rg.mLerValor("UtilizadorBD"))
+            Assert.Equal(Bd.PasswordSA, seguros.Funcoes.desencriptar(rg.mLerValor("PasswordBD")))
+            Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM entidades")) > 0)
+            Assert.True(CInt(Bd.Escalar(Programa.BaseDemo, "SELECT COUNT(*) FROM filtros WHERE sistema = 1 AND inicial = 1")) > 0)
+        Finally
+            Programa.Apagar(Programa.BaseDemo)
+        End Try
     End Sub
 
     <Fact>
