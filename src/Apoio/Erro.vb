@@ -21,8 +21,10 @@ Public Class Erro
     ''' Builds a new form on each call and blocks until the user closes it.
     ''' </summary>
     Public Shared Sub mMostrar(ByVal stTituloAux As String, ByVal stMensagemAux As String, ByVal stDetalhesAux As String, Optional ByVal icIconAux As IconCaixa = IconCaixa.Informacao)
-        Dim fmAux As New Erro()
-        fmAux.Show(stTituloAux, stMensagemAux, stDetalhesAux, icIconAux)
+        Using fmAux As New Erro()
+            fmAux.Show(stTituloAux, stMensagemAux, stDetalhesAux, icIconAux)
+            If fmAux.pcIcon.Image IsNot Nothing Then fmAux.pcIcon.Image.Dispose()
+        End Using
     End Sub
 
     Public Overloads Sub Show(ByVal stTituloAux As String, ByVal stMensagemAux As String, ByVal stDetalhesAux As String, Optional ByVal icIconAux As IconCaixa = IconCaixa.Informacao)
