@@ -144,7 +144,7 @@ Public Class mailMerge
             If CType(sender, Panel) Is plPainel1 Then lbDica.Text = "Criar um documento ou configurar um modelo de documento?"
             If CType(sender, Panel) Is plPainel2 Then lbDica.Text = "Criar um documento utilizando um modelo de documento"
             If CType(sender, Panel) Is plPainel3 Then lbDica.Text = "Criar/editar um modelo de documento"
-            If CType(sender, Panel) Is plPainel4 Then lbDica.Text = "Finalizar assistente"
+            If CType(sender, Panel) Is plPainel5 Then lbDica.Text = "Finalizar assistente"
         End If
     End Sub
 
