@@ -252,6 +252,7 @@ Public Class relatorios
             If .ShowDialog = DialogResult.OK Then
                 Me.mLerRelatorios()
             End If
+            .Dispose()
 
         End With
 
@@ -360,6 +361,7 @@ Public Class relatorios
                 Return
             End If
             If .ShowDialog() <> DialogResult.OK Then
+                .Dispose()
                 Return
             End If
         End With
@@ -367,6 +369,7 @@ Public Class relatorios
         ' abre relatório
         Dim relat As seguros.ArmazemIDs.IDsRelatorios = relatorios.pRelatorio
         Impressao.sAbrirRelatorio(slParametrosAux, slFormulasAux, fuFiltroAux, relat.pFicheiro, relat.pNome, relat.pMostrarGrupos, relatorios.pForcarJanela)
+        relatorios.Dispose()
 
     End Sub
 
@@ -393,6 +396,7 @@ Public Class relatorios
                 Return
             End If
             If .ShowDialog() <> DialogResult.OK Then
+                .Dispose()
                 Return
             End If
         End With
@@ -400,6 +404,7 @@ Public Class relatorios
         ' abre relatório
         Dim relat As seguros.ArmazemIDs.IDsRelatorios = relatorios.pRelatorio
         Impressao.sAbrirRelatorio(slParametrosAux, slFormulasAux, stWhereCrystalAux, arCamposNoWhereAux, relat.pFicheiro, relat.pNome, relat.pMostrarGrupos, relatorios.pForcarJanela)
+        relatorios.Dispose()
 
     End Sub
 
