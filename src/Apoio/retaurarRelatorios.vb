@@ -45,9 +45,9 @@ Public Class retaurarRelatorios
         SRead.Close()
         Fstream.Close()
 
-        ' The system reports are deleted and the script recreates them, all in one batch, so the
-        ' script must re-insert every report flagged sistema = 1.
-        strComando = "DELETE FROM relatorios WHERE (sistema = 1)" & vbCrLf & vbCrLf & strComando
+        ' The system reports are deleted and the script recreates them, all in one batch and one
+        ' transaction, so the script must re-insert every report flagged sistema = 1.
+        strComando = "SET XACT_ABORT ON" & vbCrLf & "BEGIN TRANSACTION" & vbCrLf & "DELETE FROM relatorios WHERE (sistema = 1)" & vbCrLf & vbCrLf & strComando & vbCrLf & "COMMIT TRANSACTION"
 
         'substituir a linha do caminho
         strComando = Replace(strComando, "@caminho='C:\'", "@caminho='" & Replace(lpRelatorios.pPasta, "'", "''") & "'")
