@@ -392,6 +392,7 @@ Partial Public Class servidor
         pbTarefa.Value = 0
 
         Dim stConstante As String = lerFicheiro("cconteudo.sql")
+        If stConstante = "ND" Then Exit Sub
         Dim stConteudo As String = lerFicheiro("conteudo.sql")
         If stConteudo = "ND" Then Exit Sub
         If Me.rbEntrar.Checked And Me.rbCriarBD.Checked And Me.rbBdVazia.Checked Then
