@@ -54,6 +54,8 @@ Public Class Sobre
         Catch exc As Exception
             MessageBox.Show(exc.Message, AssemblyInfo.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+            oWebSite.Dispose()
         End Try
 
     End Sub
