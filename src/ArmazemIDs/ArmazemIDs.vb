@@ -343,7 +343,7 @@ Public Class IDsDevolucoes
             Case seguros.JanelasTipos.DevolucoesApolices
 
                 inIndiceInicializar = 1
-                blTemPermissao = seguros.Funcoes._pmPermissoes.mPermissao(seguros.PermissoesTipos.agentesV)
+                blTemPermissao = seguros.Funcoes._pmPermissoes.mPermissao(seguros.PermissoesTipos.apolicesV)
 
             Case seguros.JanelasTipos.DevolucoesPremios
 
