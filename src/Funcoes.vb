@@ -1192,12 +1192,15 @@ Public Class Funcoes
         Dim blAberto As Boolean
 
         Try
-            ' Start returns True only when a new process was started for the file.
-            blAberto = prProcessoAux.Start
+            ' Start returns False when the file went to an application already running, which
+            ' opened it too, so only an exception counts as a failure.
+            prProcessoAux.Start()
+            blAberto = True
         Catch ex As Exception
             Apoio.Erro.mMostrar(AssemblyInfo.Title, _
             "Erro ao tentar abrir o ficheiro " & pPastaRepositorio & stNomeFicheiroAux.Trim(), _
             ex.Message, Apoio.Erro.IconCaixa.Erro)
+            Exit Sub
         End Try
 
         REM Caso haja erro ao tentar abrir
@@ -1280,7 +1283,7 @@ Public Class Funcoes
                             REM então apagar o antigo.
                             REM caso o ficheiro seja o mesmo então nao fazer nada. (Evita problemas ao apagar um ficheiro importado com o mesmo nome)
                             If CopiarFicheiro(.FileName, pPastaRepositorio & fiFicheiroAntigoAux.Name) = True AndAlso _
-                                ((fiFicheiroAntigoAux.Name <> stNomeFicheiroAntigoAux And stNomeFicheiroAntigoAux <> String.Empty) = False OrElse
+                                ((Not String.Equals(fiFicheiroAntigoAux.Name, stNomeFicheiroAntigoAux, StringComparison.OrdinalIgnoreCase) And stNomeFicheiroAntigoAux <> String.Empty) = False OrElse
                                 apagarFicheiro(pPastaRepositorio & stNomeFicheiroAntigoAux, False) = True) Then
                                 REM retorna o nome do ficheiro para se gravar
                                 Return fiFicheiroAntigoAux.Name
