@@ -179,7 +179,7 @@ Public Class Impressao
             ' connection; their fields are not counted for the filter.
             For Each ro In rpRelatorio.ReportDefinition.ReportObjects
                 If TypeOf ro Is SubreportObject Then
-                    rpSubRelatorio = rpRelatorio.OpenSubreport(ro.Name)
+                    rpSubRelatorio = rpRelatorio.OpenSubreport(CType(ro, SubreportObject).SubreportName)
                     For Each tbCrystal In rpSubRelatorio.Database.Tables
                         tliCrystal = tbCrystal.LogOnInfo
                         cciCrystal = tliCrystal.ConnectionInfo
@@ -229,14 +229,14 @@ Public Class Impressao
                 If ffdCrystal.Name.ToUpper = "AGENTENOME" Then
                     ' The text is wrapped in double quotes so the formula becomes a Crystal string
                     ' literal.
-                    ffdCrystal.Text = """" & Funcoes._fmPrincipal.Agente.Text & """"
+                    ffdCrystal.Text = """" & Funcoes._fmPrincipal.Agente.Text.Replace("""", """""") & """"
                 End If
 
                 ' This runs after the AGENTENOME default, so an "AGENTENOME" key in the formula
                 ' list overrides the agent name.
                 If Not IsNothing(_slFormulas) Then
                     If _slFormulas.IndexOfKey(ffdCrystal.Name.ToUpper) >= 0 Then
-                        ffdCrystal.Text = """" & CType(_slFormulas(ffdCrystal.Name.ToUpper), String) & """"
+                        ffdCrystal.Text = """" & CType(_slFormulas(ffdCrystal.Name.ToUpper), String).Replace("""", """""") & """"
                     End If
                 End If
             Next
@@ -246,6 +246,10 @@ Public Class Impressao
                 rpRelatorio.RecordSelectionFormula = _stWhereCrystal
             End If
 
+            If TypeOf crvRelatorio.ReportSource Is ReportDocument Then
+                CType(crvRelatorio.ReportSource, ReportDocument).Close()
+                CType(crvRelatorio.ReportSource, ReportDocument).Dispose()
+            End If
             crvRelatorio.ReportSource = rpRelatorio
             crvRelatorio.DisplayGroupTree = _blMostraGrupos
             Return True
@@ -265,6 +269,10 @@ Public Class Impressao
         Finally
             ' Runs on success, on error and on the early return above.
             apApoio.Close()
+            If crvRelatorio.ReportSource IsNot rpRelatorio Then
+                rpRelatorio.Close()
+                rpRelatorio.Dispose()
+            End If
         End Try
 
     End Function

@@ -130,6 +130,13 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Friend Sub New(ByVal stNome As String)
             MyBase.New(stNome)
         End Sub
+
+        ' A report file names a subreport once, so the object and the subreport share that name.
+        Public ReadOnly Property SubreportName As String
+            Get
+                Return Name
+            End Get
+        End Property
     End Class
 
     Public Class DataDefinition

@@ -114,6 +114,14 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Return _dcSubrelatorios(subreportName)
         End Function
 
+        ' Load reads the whole file at once and keeps no file or connection open, so closing and
+        ' disposing have nothing to release.
+        Public Sub Close()
+        End Sub
+
+        Public Sub Dispose()
+        End Sub
+
         ''' <summary>The file Load read; for the viewer.</summary>
         Friend ReadOnly Property Ficheiro As String
             Get
