@@ -672,7 +672,8 @@ SeguintePaV:
                 ' Window kinds not listed here, such as the contact and certificate lists, delete
                 ' nothing.
                 Case Else
-                    Exit Sub
+                    blContinua = False
+                    GoTo SeguintePaV
 
             End Select
 
