@@ -468,9 +468,8 @@ Partial Public Class Principal
                     .Dispose()
                 Else
                     .Show()
+                    Apoio.Dicas.mTexto(JanelasTipos.ImportacaoCompanhia)
                 End If
-
-                Apoio.Dicas.mTexto(JanelasTipos.ImportacaoCompanhia)
             End With
         End If
     End Sub
