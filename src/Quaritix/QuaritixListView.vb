@@ -39,7 +39,7 @@ Namespace Quaritix
                         Dim dtDataAux As Date = ojValorAux
                         If dtDataAux.Hour = 0 And dtDataAux.Minute = 0 And dtDataAux.Second = 0 Then
                             'Data sem horas
-                            formatarElemento = Format(dtDataAux, "d")
+                            Return Format(dtDataAux, "d")
                         End If
                     End If
 
@@ -428,19 +428,20 @@ Namespace Quaritix
 
                             swFluxoAux.WriteLine(stLinhaAux)
                             ' DoEvents lets the cancel button set pCancelou. Cancelling stops at
-                            ' the current row and leaves a partial file, and the function still
-                            ' returns True.
+                            ' the current row, removes the partial file and the function
+                            ' returns False.
                             System.Windows.Forms.Application.DoEvents()
 
                             With faEstadoAux
                                 .pbProgresso.PerformStep()
                                 .BringToFront()
-                                If .pCancelou Then Exit For
+                                If .pCancelou Then blExportado = False : Exit For
                             End With
                         Next
                     End With
                     swFluxoAux.Close()
                     fsFicheiroAux.Close()
+                    If Not blExportado Then apagarFicheiro(stFicheiroAux, False)
 
                     swFluxoAux = Nothing
                     fsFicheiroAux = Nothing
@@ -454,6 +455,7 @@ Namespace Quaritix
                     ' paths.
                     Apoio.Erro.mMostrar("Ficheiro", "Impossível criar/escrever no ficheiro de exportação", excepcaoAux.Message, Apoio.Erro.IconCaixa.Erro)
                 Finally
+                    If fsFicheiroAux IsNot Nothing Then fsFicheiroAux.Close()
                     faEstadoAux.Close()
                 End Try
             End If
@@ -573,6 +575,7 @@ Namespace Quaritix
                     blExportado = False
                     Apoio.Erro.mMostrar("Ficheiro", "Impossível criar/escrever no ficheiro de exportação", excepcaoAux.Message, Apoio.Erro.IconCaixa.Erro)
                 Finally
+                    If fsFicheiroAux IsNot Nothing Then fsFicheiroAux.Close()
                     faEstadoAux.Close()
                 End Try
             End If
