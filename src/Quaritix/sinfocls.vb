@@ -323,7 +323,7 @@ Public Class QuaritixComboBox
         If ceCampoAux.blTipoInteiro Then
             ' Integer fields are written into the SQL as the value itself. They reach this line
             ' from fazWhere only after IsNumeric has passed.
-            stWhereAux &= "= " & CStr(ojValorAux) & " "
+            stWhereAux &= "= " & CDec(ojValorAux).ToString(System.Globalization.CultureInfo.InvariantCulture) & " "
         Else
             ' Text fields become parameters numbered by the list size, @p0, @p1 and so on. Spaces
             ' turn into wildcards, so "ana silva" becomes "%ana%silva%".
@@ -334,11 +334,12 @@ Public Class QuaritixComboBox
     End Sub
 
     ''' <summary>
-    ''' The same typed text is tried against both fields, joined by OR. Any extra filter is ANDed
+    ''' The same typed text is tried against both fields, and a given key against the first, joined
+    ''' by OR. Any extra filter is ANDed
     ''' outside the parentheses. An empty string is returned when neither field can take the text,
     ''' for example when both are integer fields and the text is not numeric.
     ''' </summary>
-    Private Function fazWhere() As String
+    Private Function fazWhere(Optional ByVal ojChaveAux As Object = Nothing) As String
         Dim stWhere As String = ""
         Dim ojValor1 As Object = Me.Text
         Dim ojValor2 As Object = Me.Text
@@ -352,9 +353,10 @@ Public Class QuaritixComboBox
 
         ojValor1 = verificaTextoTipo(ojValor1, Me._ceCampo1.blTipoInteiro)
         ojValor2 = verificaTextoTipo(ojValor2, Me._ceCampo2.blTipoInteiro)
-        If Not (ojValor1 Is Nothing And ojValor2 Is Nothing) Then
+        If Not (ojValor1 Is Nothing And ojValor2 Is Nothing And ojChaveAux Is Nothing) Then
             criarWhere(ojValor1, Me._ceCampo1, stWhere)
             criarWhere(ojValor2, Me._ceCampo2, stWhere)
+            criarWhere(ojChaveAux, Me._ceCampo1, stWhere)
             stWhere &= ") "
             If Me._stWhereSQLAdicional.Trim <> "" Then
                 stWhere &= "AND " & Me._stWhereSQLAdicional & " "
@@ -539,9 +541,7 @@ Public Class QuaritixComboBox
         ojValor1 = CType(Me.SelectedItem, ListaElemento).pValor1
         If ojValor1 Is Nothing Or ojValor1 Is System.DBNull.Value Then Return False
 
-        stWhere = Me.fazWhere()
-
-        criarWhere(ojValor1, Me._ceCampo1, stWhere)
+        stWhere = Me.fazWhere(ojValor1)
 
         ' Only whether a row exists matters, so the SELECT is limited to one row.
         srCmd = New SqlCommand(Replace(Me._stSelectSQL, "SELECT", "SELECT TOP 1") & stWhere, pLigacao.conexao)
@@ -694,7 +694,7 @@ Public Class ListaElemento
 
         Dim stEspacos As String = " ", itCont As Integer
 
-        For itCont = Len(ojValorAux) To itEspacosAux
+        For itCont = Len(Convert.ToString(ojValorAux)) To itEspacosAux
             stEspacos &= " "
         Next
 
