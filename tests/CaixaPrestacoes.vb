@@ -256,7 +256,7 @@ Public Class CaixaPrestacoes
     End Sub
 
     ' J39: ImportarCompanhia > Configurar > Novo: a delimited model of premiums with its field
-    ' grid; then Propriedades (fixed width, one field less) and Apagar.
+    ' grid; then Propriedades (fixed width, one field less), Propriedades with another table, and Apagar.
     <Fact>
     Public Sub ModelosDeImportacao()
         Dim erros As New List(Of String)
@@ -282,6 +282,12 @@ Public Class CaixaPrestacoes
                                 "(SELECT valor FROM modelosImportacaoCampos c WHERE c.IDModeloImportacao = m.IDModeloImportacao AND campoSQL = 'IDAgente'), ',', " & _
                                 "(SELECT caracterInicio FROM modelosImportacaoCampos c WHERE c.IDModeloImportacao = m.IDModeloImportacao AND campoSQL = 'IDCompanhia'), ',', " & _
                                 "(SELECT GROUP_CONCAT(campoSQL ORDER BY ordem SEPARATOR ';') FROM modelosImportacaoCampos c WHERE c.IDModeloImportacao = m.IDModeloImportacao)) FROM modelosImportacao m"))
+                            ' Another table: the fields of the old one go from the database too.
+                            Modelo(f.miPropriedades, Sub(m)
+                                                         m.cbTabela.SelectedIndex = 9
+                                                         Campo(m, "IDRamo", 1)
+                                                     End Sub)
+                            Assert.Equal("IDRamo", Bd.Escalar(Programa.BaseTestes, "SELECT GROUP_CONCAT(campoSQL) FROM modelosImportacaoCampos"))
                             f.miApagar.PerformClick()
                             Assert.Equal(0, f.lvModelos.Items.Count)
                         End Sub, erros, resposta:=DialogResult.Yes)

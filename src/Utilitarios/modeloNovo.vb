@@ -108,9 +108,9 @@ Public Class modeloNovo
         ' validation.
         If Not lfFicheiro.mExisteFicheiro() And lfFicheiro.pFicheiro <> "" Then
             mResult = False
-            stErros = "- O ficheiro não existe"
+            stErros &= CStr(IIf(stErros = "", "", ControlChars.NewLine)) & "- O ficheiro não existe"
         End If
-        Funcoes.mostrarErroValidacao(mResult, "- Tem de preencher um nome" & ControlChars.NewLine & stErros)
+        Funcoes.mostrarErroValidacao(mResult, CStr(IIf(txNome.Text.Trim = "", "- Tem de preencher um nome" & ControlChars.NewLine, "")) & stErros)
 
         Return mResult
     End Function
@@ -309,12 +309,14 @@ Public Class modeloNovo
             '--- Retira outros modelos preferenciais caso o modelo seja preferencial
             '-------------------------------------------------------------------
             If Me.chPreferencial.Checked Then
-                ' This UPDATE has no WHERE clause, so it clears preferencial on every template in
-                ' the table, including other agents' private ones. It runs inside the save
+                ' This UPDATE clears preferencial on the shared templates and on the current
+                ' agent's private ones. It runs inside the save
                 ' transaction, so a later rollback restores the previous preferred template.
                 Dim stSQL As String = "UPDATE modelosImportacao " & _
-                                      "SET preferencial = 0 "
+                                      "SET preferencial = 0 " & _
+                                      "WHERE (IDAgente IS NULL OR IDAgente = @PIDAgente)"
                 Dim sc As New SqlCommand(stSQL, pLigacao.conexao)
+                sc.Parameters.Add(Funcoes.criarParametro("PIDAgente", SqlDbType.NVarChar, Funcoes._stIDAgente))
                 sc.Transaction = trAux
                 If Not cnAux.executarReader(sc) Then
                     trAux.Rollback()
@@ -375,7 +377,9 @@ Public Class modeloNovo
     ''' </summary>
     Private Sub cbTabela_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTabela.SelectedIndexChanged
         If Me.gmModelos.pEstiloActivado Then
-            _dsDetalhes.Tables(0).Rows.Clear()
+            For itLinha As Integer = _dsDetalhes.Tables(0).Rows.Count - 1 To 0 Step -1
+                If _dsDetalhes.Tables(0).Rows(itLinha).RowState <> DataRowState.Deleted Then _dsDetalhes.Tables(0).Rows(itLinha).Delete()
+            Next
             Me.gmModelos.mConfiguraCombo(CType(Me.cbTabela.SelectedItem, Quaritix.ListaElemento).pValor1)
         End If
     End Sub
