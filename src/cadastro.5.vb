@@ -866,7 +866,7 @@ Partial Public Class Cadastro
             If jnForm.pJanelaNO <> JanelasTipos.Nenhuma Then
                 jnForm.tvSeccoes.SelectedNode = jnForm.tvSeccoes.Nodes(0)
             Else
-                jnForm.mChamarCadastro()
+                jnForm.pSemErros = jnForm.mChamarCadastro()
             End If
 
             ' A reused window whose reload failed is disposed rather than left open on stale data.
