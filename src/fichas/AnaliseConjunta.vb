@@ -327,7 +327,7 @@ Public Class AnaliseConjunta
             If stDescricao <> "" Then stDescricao = stDescricao & ", "
             stDescricao = stDescricao & "Colaborador: " & cbColaborador.mValor2SeleccionadoStr(True)
         End If
-        If txDtInicio.Text <> "" Then
+        If txDtInicio.Text <> "" Or txDtFim.Text <> "" Then
             If stDescricao <> "" Then stDescricao = stDescricao & ", "
             stDescricao = stDescricao & "Com dt.Criação da tabela " & cbTabela.Text & " de " & txDtInicio.Text & " a " & txDtFim.Text
         End If
