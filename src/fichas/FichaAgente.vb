@@ -231,7 +231,7 @@ Public Class FichaAgente
                 c.mostraErro(True)
 
                 'Se o utilizador actualizou o agente actual então ler o IRS
-                If _stIDAgente = Funcoes._stIDAgente Then
+                If gravar AndAlso _stIDAgente = Funcoes._stIDAgente Then
                     _dbIRS = CDbl(txIRS.Text)
                     pPastaRepositorio = txRepositorio.Text.Trim
                 End If
