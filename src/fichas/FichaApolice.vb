@@ -372,6 +372,7 @@ Public Class FichaApolice
                 Dim stIDRamoAux As String = _stIDRamo
                 Dim stIDRamoDesc As String = cbRamo.mValor2SeleccionadoStr(True)
                 Dim stIDApoliceAux As String = _stIDApolice
+                drAux.Close()
                 Me.limparFormulario()
                 _stIDCompanhia = stIDCompanhiaAux
                 _stIDRamo = stIDRamoAux
