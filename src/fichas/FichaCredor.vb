@@ -119,6 +119,7 @@ Public Class FichaCredor
                 limparFormulario()
             Else
                 Dim stIDAux As String = _stIDCredor
+                drAux.Close()
                 limparFormulario()
                 _stIDCredor = stIDAux
                 txIDCredor.Text = _stIDCredor
