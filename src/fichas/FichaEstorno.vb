@@ -299,6 +299,7 @@ Public Class FichaEstorno
                     stNomeTomadorAux = lbTomador.Text
                     stIDEstornoAntigaAux = _stIDEstorno
 
+                    drAux.Close()
                     limparFormulario()
                     _stIDCompanhia = stIDCompanhiaAntigaAux
                     _stIDRamo = stIDRamoAntigoAux
