@@ -233,6 +233,7 @@ Public Class FichaParticipacao
                 stAux1 = lbTomador.Text
                 stAux8 = _stIDParticipacao
 
+                drAux.Close()
                 limparFormulario()
 
                 _stIDCompanhia = stAux2
