@@ -418,6 +418,7 @@ Partial Public Class FichaPremio
                     Dim stNomeTomadorAux As String = lbTomador.Text
                     Dim stIDReciboAux As String = _stIDRecibo
 
+                    drAux.Close()
                     limparFormulario()
                     'recupera os id
                     _stIDCompanhia = stIDCompanhiaAux
