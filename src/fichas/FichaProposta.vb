@@ -320,6 +320,7 @@ Partial Public Class FichaProposta
                     Dim stRamo_ As String = cbRamo.mValor2SeleccionadoStr(True)
                     Dim stIDProposta As String = _stIDProposta
 
+                    drAux.Close()
                     limparFormulario()
 
                     _stIDCompanhia = stIDCompanhia_
