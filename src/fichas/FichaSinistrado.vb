@@ -166,6 +166,7 @@ Public Class FichaSinistrado
                 limparFormulario()
             Else
                 Dim stIDSinistradoAux As String = _stIDSinistrado
+                drAux.Close()
                 limparFormulario()
                 Me._stIDSinistrado = stIDSinistradoAux
                 txIDSinistrado.Text = _stIDSinistrado
@@ -273,6 +274,7 @@ Public Class FichaSinistrado
             numeroValido(txPColectiva.Text, "Nº.Pess.Colectiva", stMsg, False) And _
             numeroValido(txCae.Text, "CAE", stMsg, False) And _
             numeroValido(txBi.Text, "Nº. BI", stMsg, False) And _
+            dataValida(txDtBi.Text, "Dt.BI", stMsg) And _
             dataValida(txDtValidadeBi.Text, "Dt.Validade BI", stMsg) And _
             dataValida(txDtNascimento.Text, "Dt.Nascimento", stMsg) And _
             dataCombo(cbActividade, "Actividade", stMsg) And _
