@@ -285,9 +285,8 @@ Public Class FichaSinistro
 
             If cs.executarReader(dr, scSelect) Then
                 blExiste = dr.Read()
-
+                dr.Close()
             End If
-            dr.Close()
             pLigacao.fechar()
 
             cs.mostraErro(True)
@@ -357,6 +356,7 @@ Public Class FichaSinistro
                     Dim stTomadorIDAux As String = lbTomador.Tag
                     Dim stTomadorNomeAux As String = lbTomador.Text
                     Dim stIDSinistroAux As String = _stIDSinistro
+                    drAux.Close()
                     limparFormulario()
                     _stIDCompanhia = stIDCompanhiaAux
                     _stIDRamo = stIDRamoAux
