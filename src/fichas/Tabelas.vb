@@ -270,6 +270,9 @@ Public Class Tabelas
         'Para retornar Erro
         pSemErros = True
 
+        Dim stTabelaAnterior As String = _stTabela
+        Dim stCampoAnterior As String = _stCampoID
+        Dim cdAnterior As SqlCommand = _daAdapter.SelectCommand
         'Apanha a parte de baixo do campo (Nome da tabela a Apresentar
         Dim stNoAux As String = encontrarSelect(stCaminhoAux)
         If stNoAux = "" Then
@@ -286,6 +289,9 @@ Public Class Tabelas
         Dim dsNovo As New DataSet
 
         If Not pLigacao.abrir Then
+            _stTabela = stTabelaAnterior
+            _stCampoID = stCampoAnterior
+            _daAdapter.SelectCommand = cdAnterior
             pSemErros = False
             Return False
         End If
@@ -297,6 +303,9 @@ Public Class Tabelas
 
         'se tiver ocorrido um erro só mostra a página em branco e assinala erro
         If Not mChamarRelacao Then
+            _stTabela = stTabelaAnterior
+            _stCampoID = stCampoAnterior
+            _daAdapter.SelectCommand = cdAnterior
             pSemErros = False
             Exit Function
         End If
