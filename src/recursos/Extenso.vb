@@ -53,10 +53,11 @@ Public Class Extenso
                 stExtenso = stExtenso & extensoaux(CInt(lgUnidades))
         End Select
 
-        ' An amount of exactly one million reads "um milhão de euros".
-        If lgMilhoes = 1 And lgMilhares = 0 And lgUnidades = 0 Then
+        ' A whole number of millions reads "um milhão de euros" or "dois milhões de euros".
+        ' An amount below one euro has no euros part.
+        If lgMilhoes >= 1 And lgMilhares = 0 And lgUnidades = 0 Then
             stExtenso = stExtenso & " de euros"
-        Else
+        ElseIf stExtenso <> String.Empty Then
             stExtenso = stExtenso & " euros"
         End If
 
@@ -64,7 +65,7 @@ Public Class Extenso
             Case 0
                 ' Não faz nada
             Case Is > 0
-                stExtenso = stExtenso & " e" & extensoaux(itCents) & " cêntimos"
+                stExtenso = stExtenso & If(stExtenso = String.Empty, "", " e") & extensoaux(itCents) & " cêntimos"
         End Select
 
         ' Every fragment begins with a space. This drops the first one, and the next line
