@@ -81,7 +81,10 @@ Namespace recursos
                     Dim rkChaveAux As Microsoft.Win32.RegistryKey = _
                         Microsoft.Win32.Registry.LocalMachine.OpenSubKey(_stChaveNome, blEscritaAux)
                     If IsNothing(rkChaveAux) = True Then
-                        mAbrirChave = mCriarChave()
+                        If mCriarChave() = True Then
+                            _rkChave = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(_stChaveNome, blEscritaAux)
+                            mAbrirChave = Not IsNothing(_rkChave)
+                        End If
                     Else
                         _rkChave = rkChaveAux
                         mAbrirChave = True
@@ -108,6 +111,7 @@ Namespace recursos
             Try
                 If IsNothing(_rkChave) = False Then
                     _rkChave.Close()
+                    _rkChave = Nothing
                 End If
                 mFecharChave = True
             Catch Excepc As Exception
@@ -125,6 +129,7 @@ Namespace recursos
             Try
                 Dim vlRegistoAux As Microsoft.Win32.RegistryKey = _
                     Microsoft.Win32.Registry.LocalMachine.CreateSubKey(_stChaveNome)
+                vlRegistoAux.Close()
                 mCriarChave = True
             Catch Excepc As Exception
                 _stUltimoErroTipo = "Registry"
