@@ -69,9 +69,9 @@ Namespace recursos
 
                     End While
 
-                    ' OpenOrCreate does not truncate an existing file, so writing from position 0
-                    ' leaves any longer earlier content after the new lines.
-                    fiArquivo = New IO.FileStream(stFicheiroAux, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                    ' Create truncates an existing file, so no earlier content remains after the
+                    ' new lines.
+                    fiArquivo = New IO.FileStream(stFicheiroAux, IO.FileMode.Create, IO.FileAccess.Write)
                     swEscrever = New IO.StreamWriter(fiArquivo)
 
                     With swEscrever
@@ -293,6 +293,11 @@ Namespace recursos
                 ' The status window is hidden before the error message is shown, and Finally
                 ' closes it on every path.
                 ecEstado.Hide()
+
+                Try
+                    IO.File.Delete(stFicheiro)
+                Catch
+                End Try
 
                 blRes = False
                 Erro.mMostrar("Word", "Impossível comunicar com o Microsoft Word", ex.Message, Erro.IconCaixa.Erro)
