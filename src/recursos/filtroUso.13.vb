@@ -574,7 +574,7 @@ Partial Public Class filtroUso
         novaLinhaBiblioteca()
         With pLinhaBiblioteca
             .campoSQL = "nome"
-            .campoSQLCompleto = "recibosCompanhias.nome"
+            .campoSQLCompleto = "colaboradores.nome"
             .sinonimo = "Colaborador"
             .nome = "Colaborador"
             .fromSQL = "LEFT OUTER JOIN colaboradores ON recibosCompanhias.IDColaborador = colaboradores.IDColaborador"

@@ -948,8 +948,7 @@ CREATE TABLE recibosCobrancas (
     CONSTRAINT PK_recibosCobrancas PRIMARY KEY (IDAgente, IDCompanhia, IDRamo, IDApolice, IDRecibo, IDCobranca)
 )
 
--- IDRecibo is numbered per agent by recibosCompanhiasInsert. nome is named by the list of
--- company receipts (filtroUso.13.vb) as recibosCompanhias.nome.
+-- IDRecibo is numbered per agent by recibosCompanhiasInsert.
 CREATE TABLE recibosCompanhias (
     IDAgente nvarchar(20) NOT NULL,
     IDRecibo bigint NOT NULL,
