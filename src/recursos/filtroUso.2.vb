@@ -589,6 +589,9 @@ Namespace recursos
                     End If
                 End If
             Next
+            If Not frValor Is Nothing Then
+                frValor.Dispose()
+            End If
         End Sub
 #End Region
     End Class
