@@ -546,10 +546,10 @@ Partial Public Class filtroUso
             .nome = "Em divida"
             .tipo = SqlDbType.Money
             .alinhamento = HorizontalAlignment.Right
-            ' This is the only INNER JOIN in the library. Under standard SQL, any receipt without
-            ' a row in v_premiosDivida drops out of the result whenever this column is part of the
+            ' A LEFT OUTER JOIN keeps receipts without a row in v_premiosDivida, leaving divida
+            ' NULL for them whenever this column is part of the
             ' query.
-            .fromSQL = "INNER JOIN v_premiosDivida ON recibos.IDAgente = v_premiosDivida.IDAgente AND recibos.IDCompanhia = v_premiosDivida.IDCompanhia AND recibos.IDRamo = v_premiosDivida.IDRamo And recibos.IDApolice = v_premiosDivida.IDApolice And recibos.IDRecibo = v_premiosDivida.IDRecibo"
+            .fromSQL = "LEFT OUTER JOIN v_premiosDivida ON recibos.IDAgente = v_premiosDivida.IDAgente AND recibos.IDCompanhia = v_premiosDivida.IDCompanhia AND recibos.IDRamo = v_premiosDivida.IDRamo And recibos.IDApolice = v_premiosDivida.IDApolice And recibos.IDRecibo = v_premiosDivida.IDRecibo"
             .formato = "N"
             .tamanho = 90
             .soma = True
