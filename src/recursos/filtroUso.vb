@@ -389,6 +389,8 @@ Partial Public Class filtroUso
         If _dsApoio.Filtro.Count = 0 Then
             If _lbTitulo IsNot Nothing And _stCampoSQLMax <> "" Then
                 _lbTitulo.Text = "Registos dos últimos 20 dias"
+            ElseIf _lbTitulo IsNot Nothing Then
+                _lbTitulo.Text = _txNomeFiltro.Text
             End If
             Return True
         End If
