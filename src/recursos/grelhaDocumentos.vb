@@ -171,28 +171,28 @@ Public Class grelhaDocumentos
         ' CurrentRowIndex is -1 when the grid has no current row, so each button does nothing
         ' then. DataSource must be a DataTable for the casts below.
         If dgGrelha.CurrentRowIndex < 0 Then Exit Sub
-        Funcoes.Repositorio_abrir(CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro").ToString())
+        Funcoes.Repositorio_abrir(CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro").ToString())
     End Sub
 
     Private Sub btImportar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btImportar.Click
         If dgGrelha.CurrentRowIndex < 0 Then Exit Sub
-        Dim stNomeFicheiro As String = Funcoes.Repositorio_Importar(CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro").ToString())
+        Dim stNomeFicheiro As String = Funcoes.Repositorio_Importar(CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro").ToString())
         ' An empty result means nothing was imported, so the stored file name is kept.
-        If stNomeFicheiro <> "" Then CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro") = stNomeFicheiro
+        If stNomeFicheiro <> "" Then CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro") = stNomeFicheiro
     End Sub
 
     Private Sub btApagar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btApagar.Click
         If dgGrelha.CurrentRowIndex < 0 Then Exit Sub
         ' The file name field is cleared only when Repositorio_Apagar returns True.
-        If Funcoes.Repositorio_Apagar(CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro").ToString()) Then
+        If Funcoes.Repositorio_Apagar(CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro").ToString()) Then
             ' apagou o ficheiro, logo limpar o campo
-            CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro") = String.Empty
+            CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro") = String.Empty
         End If
     End Sub
 
     Private Sub btExportar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btExportar.Click
         If dgGrelha.CurrentRowIndex < 0 Then Exit Sub
-        Funcoes.Repositorio_Exportar(CType(dgGrelha.DataSource, DataTable).Rows(dgGrelha.CurrentRowIndex).Item("nomeFicheiro").ToString())
+        Funcoes.Repositorio_Exportar(CType(dgGrelha.DataSource, DataTable).DefaultView(dgGrelha.CurrentRowIndex).Row.Item("nomeFicheiro").ToString())
     End Sub
 
     ''' <summary>
