@@ -498,7 +498,7 @@ Public Class grelhaModelosImportacao
 
         ' Fills the field combo from the current shared table type, which is Premios unless an
         ' earlier call changed it.
-        configuraRecibos()
+        mConfiguraCombo(_jtTabela)
     End Sub
 
     ''' <summary>
@@ -551,9 +551,9 @@ Public Class grelhaModelosImportacao
         End Select
     End Sub
     Public Sub mEndEdit()
-        ' Cancels the edit rather than committing it, so whatever is being typed in the current
-        ' cell is discarded.
-        BindingContext.Item(dgGrelha.DataSource).CancelCurrentEdit()
+        ' Commits the edit rather than cancelling it, so whatever is being typed in the current
+        ' cell is kept.
+        BindingContext.Item(dgGrelha.DataSource).EndCurrentEdit()
 
     End Sub
 
@@ -564,7 +564,7 @@ Public Class grelhaModelosImportacao
         Dim dtTabelaMasterAux As DataTable
 
 
-        ' Pending cell edits are dropped before rows are deleted or moved, so no row is left half
+        ' Pending cell edits are committed before rows are deleted or moved, so no row is left half
         ' edited.
         mEndEdit()
 
@@ -584,12 +584,12 @@ Public Class grelhaModelosImportacao
 
             Dim drLinhaAuxiliar As DataRow
 
-            For Each drLinhaAuxiliar In dtTabelaMasterAux.Rows
+            For Each drLinhaAuxiliar In dtTabelaMasterAux.Select()
                 drLinhaAuxiliar.Delete()
             Next
         ElseIf sender Is btApagaLinha Then
 
-            dtTabelaMasterAux.Rows(dgGrelha.CurrentRowIndex).Delete()
+            dtTabelaMasterAux.DefaultView(dgGrelha.CurrentRowIndex).Delete()
 
         ElseIf sender Is btSetaCima Then
 
@@ -605,8 +605,10 @@ Public Class grelhaModelosImportacao
             'movendo para baixo
             Funcoes.MoveRowDePara(dgGrelha.CurrentRowIndex, dgGrelha.CurrentRowIndex + 1, dtTabelaMasterAux)
 
-            ' The selection moves down with the row.
-            dgGrelha.CurrentRowIndex = dgGrelha.CurrentRowIndex + 1
+            ' The selection moves down with the row; on the last row it stays where it is.
+            If dgGrelha.CurrentRowIndex + 1 <= dtTabelaMasterAux.DefaultView.Count - 1 Then
+                dgGrelha.CurrentRowIndex = dgGrelha.CurrentRowIndex + 1
+            End If
 
         End If
 
