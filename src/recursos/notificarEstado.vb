@@ -35,9 +35,9 @@ Namespace recursos
         '-------------------------------------------------------------------------------------------------
         Public Sub mMostrar(ByVal stTextoAux As String)
 
-            crRatoAux = Cursor.Current
+            If Not _blRestaurar Then crRatoAux = Cursor.Current
             Cursor.Current = Cursors.WaitCursor
-            _stTextoStatusAnterior = _spPainel.Text
+            If Not _blRestaurar Then _stTextoStatusAnterior = _spPainel.Text
             _spPainel.Text = stTextoAux
             _spPainel.Parent.Refresh()
             _blRestaurar = True
