@@ -179,16 +179,19 @@ Public Class Intervenientes
                             f.txNome.Text = "Tomador onze"
                             f.txContribuinte.Text = "abc"
                             f.txDtNascimento.Text = "31/02/1990"
+                            f.txDtBi.Text = "abc"
                             Linha(f.dgContactos, "nome", "Sem código")
                             Clicar(f.btConfirmar)
                             Assert.Equal(1, erros.Count)
                             Assert.Contains("Contribuinte", erros(0))
                             Assert.Contains("Dt.Nascimento", erros(0))
+                            Assert.Contains("Dt.BI", erros(0))
                             Assert.Contains("Contactos", erros(0))
 
                             ' A detail row the database refuses undoes the card's INSERT too.
                             f.txContribuinte.Text = "123"
                             f.txDtNascimento.Text = ""
+                            f.txDtBi.Text = ""
                             Linhas(f.dgContactos)(0)("IDContacto") = "1"
                             Linha(f.dgContactos, "IDContacto", "1", "nome", "Código repetido")
                             Clicar(f.btConfirmar)

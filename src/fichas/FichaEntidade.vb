@@ -174,6 +174,7 @@ Public Class FichaEntidade
                 limparFormulario()
             Else
                 Dim stIDEntidadeAux As String = Me._stIDEntidade
+                drAux.Close()
                 limparFormulario()
                 Me._stIDEntidade = stIDEntidadeAux
                 Me.txIDEntidade.Text = Me._stIDEntidade
@@ -307,6 +308,7 @@ locSaida:
                     (dataValida(txCatC.Text, "Cat.C", stAux)) And _
                     (dataValida(txCatD.Text, "Cat.D", stAux)) And _
                     (dataValida(txCatE.Text, "Cat.E", stAux)) And _
+                    (dataValida(txDtBi.Text, "Dt.BI", stAux)) And _
                     (dataValida(txDtValidadeBi.Text, "Dt.Validade BI", stAux)) And _
                     (dataValida(txDtNascimento.Text, "Dt.Nascimento", stAux)) And _
                     (dataCombo(cbActividade, "Actividade", stAux)) And _
