@@ -131,6 +131,7 @@ Public Class FichaCompanhia
                 Dim stIDAgenteNome As String = cbAgente.mValor2SeleccionadoStr(True)
 
                 Dim stIDCompanhia As String = _stIDCompanhia
+                drAux.Close()
                 limparFormulario()
 
                 _stIDAgente = stIDAgente
