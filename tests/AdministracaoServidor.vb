@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
-' J62, J64-J68: the server wizard's administration of the server and its databases, and
+' The server wizard's administration of the server and its databases, and
 ' "Executar SQL".
 Public Class AdministracaoServidor
 
@@ -43,7 +43,7 @@ Public Class AdministracaoServidor
     End Function
 
     <Fact>
-    Public Sub J62_AlteraABaseDeTrabalhoEOArranqueSeguinteUsaA()
+    Public Sub AlteraABaseDeTrabalhoEOArranqueSeguinteUsaA()
         Programa.Configurar(Programa.BaseTestes)
         Registo.Escrever("BaseDadosBD", "outra")
         Registo.Escrever("PasswordBD", "")
@@ -75,7 +75,7 @@ Public Class AdministracaoServidor
     End Sub
 
     <Fact>
-    Public Sub J64_ApagaUmaBaseDeDadosMesmoComLigacoesAbertas()
+    Public Sub ApagaUmaBaseDeDadosMesmoComLigacoesAbertas()
         Const nome As String = "testes_w_apagar"
         Bd.Recriar(nome)
         Dim aberta As New SqlConnection(Bd.Texto(nome))
@@ -106,7 +106,7 @@ Public Class AdministracaoServidor
 
     ' The login's password is changed by the wizard, then put back through it.
     <Fact>
-    Public Sub J65_AlteraAPalavraPasseDoSA()
+    Public Sub AlteraAPalavraPasseDoSA()
         Const nova As String = "w1-nova pass"
         Dim alterar = Function(actual As String, novaPass As String, confirmacao As String) Programa.Assistente(
             Sub(s)
@@ -137,7 +137,7 @@ Public Class AdministracaoServidor
     ' The backup plan's job runs at the time the wizard gives it, a few seconds from now; its
     ' file is then restored over the database changed since, which gets back what it had.
     <Fact>
-    Public Sub J66_J67_PlanoDiarioFazACopiaQueSeRestaura()
+    Public Sub PlanoDiarioFazACopiaQueSeRestaura()
         Const nome As String = "testes_w_copia"
         Programa.Criar(nome, True)
         Dim plano As String = "Cópia de segurança da BD " & nome
@@ -211,7 +211,7 @@ Public Class AdministracaoServidor
     ' A file that is not there is refused by the wizard; one that is not a backup by the server,
     ' and the database stays as it was.
     <Fact>
-    Public Sub J67_RestauroDeUmFicheiroQueNaoServe()
+    Public Sub RestauroDeUmFicheiroQueNaoServe()
         Const nome As String = "testes_w_restauro"
         Bd.Recriar(nome)
         Bd.Executar(nome, "CREATE TABLE t (n int)" & vbNewLine & "INSERT INTO t VALUES (1)")
@@ -237,7 +237,7 @@ Public Class AdministracaoServidor
 
     ' Each batch typed is run on the working database and its result or error shown.
     <Fact>
-    Public Sub J68_ExecutarSQLCorreOLoteNaBaseDeTrabalho()
+    Public Sub ExecutarSQLCorreOLoteNaBaseDeTrabalho()
         Dim lotes As New Queue(Of String)({"CREATE TABLE execucao_sql (n int)" & vbNewLine & "INSERT INTO execucao_sql VALUES (42)", _
                                            "INSERT INTO tabela_que_nao_ha VALUES (1)"})
         Dim erros As New List(Of String)

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' J1-J8: the program's start, sign-in, session and licence, as Sub Main starts it. The licence
+' The program's start, sign-in, session and licence, as Sub Main starts it. The licence
 ' stays in demonstration mode: no key is made, only wrong codes are entered.
 Public Class Arranque
     Implements IClassFixture(Of Arranque.Base)
@@ -52,7 +52,7 @@ Public Class Arranque
         Assert.True(assistente)
     End Sub
 
-    ' J1 configured, J4: the tips, the demonstration labels and the sign-in panel with the active
+    ' A configured start: the tips, the demonstration labels and the sign-in panel with the active
     ' collaborators and the last ones chosen; Sair ends the message loop.
     <Fact>
     Public Sub ArranqueConfiguradoMostraDemonstracaoEPainelDeEntrada()
@@ -95,7 +95,7 @@ Public Class Arranque
         Assert.Equal(seguros.LicencaTipo.Nenhum, seguros.Funcoes._lcLicenca.pTipo)
     End Sub
 
-    ' J2: the operator's groups enable only what they allow; the status bar and the registry keep
+    ' The operator's groups enable only what they allow; the status bar and the registry keep
     ' who signed in.
     <Fact>
     Public Sub EntradaComPalavraPasseAbreOQueOGrupoPermite()
@@ -117,7 +117,7 @@ Public Class Arranque
         Assert.Equal("OPE", rg.mLerValor("UltimoColaborador"))
     End Sub
 
-    ' J2: a wrong password, and an empty one for a user who has one, are refused; the third
+    ' A wrong password, and an empty one for a user who has one, are refused; the third
     ' failure closes the program.
     <Fact>
     Public Sub TresEntradasRecusadasFechamOPrograma()
@@ -138,7 +138,7 @@ Public Class Arranque
         Assert.All(erros, Sub(e) Assert.Equal("Acesso recusado!", e))
     End Sub
 
-    ' J3: restarting the session closes the windows, signs out and lets another user in.
+    ' Restarting the session closes the windows, signs out and lets another user in.
     <Fact>
     Public Sub ReiniciarSessaoTrocaDeUtilizador()
         Dim erros As New List(Of String)
@@ -160,7 +160,7 @@ Public Class Arranque
         Assert.Equal(New Object() {True, 0, True, False, False, "Operador", False}, depois.ToArray)
     End Sub
 
-    ' J5: the old password is checked, the new one must be typed twice; then it signs in.
+    ' The old password is checked, the new one must be typed twice; then it signs in.
     <Fact>
     Public Sub AlterarPalavraPasse()
         Dim erros As New List(Of String)
@@ -189,7 +189,7 @@ Public Class Arranque
         Assert.True(entra)
     End Sub
 
-    ' J6: the legalise window (opened by the demonstration label) shows the machine code made
+    ' The legalise window (opened by the demonstration label) shows the machine code made
     ' from the volume serial, and refuses wrong codes without writing them.
     <Fact>
     Public Sub LegalizarRecusaCodigoErrado()
@@ -222,7 +222,7 @@ Public Class Arranque
         Assert.Null(rg.mLerValor("i"))
     End Sub
 
-    ' J7: the e-mail request and the web link go to the shell. A recording xdg-open is first on
+    ' The e-mail request and the web link go to the shell. A recording xdg-open is first on
     ' PATH: where the runtime hands the address to it, it must be the mailto: with the machine code
     ' and the http: link; where the runtime can't (Mono 6.8 never falls back to xdg-open), the
     ' program shows the runtime's error in its own message box, once a click.
@@ -269,7 +269,7 @@ Public Class Arranque
         End If
     End Sub
 
-    ' J8: the "?" label shows the HASP stand-in's error text.
+    ' The "?" label shows the HASP stand-in's error text.
     <Fact>
     Public Sub ErroDaChaveHasp()
         Dim erros As New List(Of String)

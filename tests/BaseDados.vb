@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' J63 (the wizard creates the database) and J2 (sign-in) on it.
+' The wizard creating the database, and signing in on it.
 Public Class BaseDados
 
     <Fact>

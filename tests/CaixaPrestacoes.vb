@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 12 (J32-J39): cash, the daily cash sheet, statements of account to the companies, company
+' Cash, the daily cash sheet, statements of account to the companies, company
 ' receipts and the import from company files, as their user runs them.
 Public Class CaixaPrestacoes
 
@@ -9,7 +9,7 @@ Public Class CaixaPrestacoes
         Programa.NovaBaseTestes()
     End Sub
 
-    ' J32: Novo > Caixa, a company chosen (F2 and a pick), the movement filled in and confirmed;
+    ' Novo > Caixa, a company chosen (F2 and a pick), the movement filled in and confirmed;
     ' then the same movement opened from the Caixa list, changed and confirmed.
     <Fact>
     Public Sub CaixaNovaEActualizada()
@@ -42,7 +42,7 @@ Public Class CaixaPrestacoes
         Assert.Equal("Talão", Bd.Escalar(Programa.BaseTestes, "SELECT nome FROM caixaDocumentos WHERE IDCompanhia = 'HOR' AND IDCaixa = 2 AND IDDocumento = 'D1'"))
     End Sub
 
-    ' J33: Análise > Folha de caixa for today: the totals, the four lists, a cash movement opened,
+    ' Análise > Folha de caixa for today: the totals, the four lists, a cash movement opened,
     ' a new one, one deleted, the list exported, printed and a letter.
     <Fact>
     Public Sub FolhaDeCaixa()
@@ -96,7 +96,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(0, Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM caixa WHERE IDCompanhia = 'HOR'"))
     End Sub
 
-    ' J34: Novo > Prestação de contas for Horizonte: the documents marked for the next statement,
+    ' Novo > Prestação de contas for Horizonte: the documents marked for the next statement,
     ' the stamp duty, Confirmar (the documents go into statement 1 and are archived), "Recibo" (in
     ' the company receipt window already open).
     <Fact>
@@ -136,7 +136,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(1, CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM caixaPrestacao WHERE IDCompanhia = 'HOR' AND IDCaixa = 1 AND IDPrestacao = 1")))
     End Sub
 
-    ' J34: statement 1 of Mútua do Centro opened from the Prestações list (prestacaoAntiga), a
+    ' Statement 1 of Mútua do Centro opened from the Prestações list (prestacaoAntiga), a
     ' document of it opened, printed and changed.
     <Fact>
     Public Sub PrestacaoAntiga()
@@ -167,7 +167,7 @@ Public Class CaixaPrestacoes
         Assert.Equal("Conferida", Bd.Escalar(Programa.BaseTestes, "SELECT observacoes FROM prestacao WHERE IDCompanhia = 'MUT' AND IDPrestacao = 1"))
     End Sub
 
-    ' J35: "Incluir na próxima prestação" from the Prémios, Estornos, Sinistros and Caixa lists,
+    ' "Incluir na próxima prestação" from the Prémios, Estornos, Sinistros and Caixa lists,
     ' and "Retirar da próxima prestação" from the Prémios list.
     <Fact>
     Public Sub ProximaPrestacao()
@@ -185,7 +185,7 @@ Public Class CaixaPrestacoes
             "(SELECT prestacao FROM caixa WHERE IDCompanhia = 'ATL' AND IDCaixa = 1), ',', (SELECT prestacao FROM recibos WHERE IDRecibo = 'R-30001'))"))
     End Sub
 
-    ' J36: R-50001 taken out of statement 1 of Mútua do Centro ("Retirar de prestação antiga") and
+    ' R-50001 taken out of statement 1 of Mútua do Centro ("Retirar de prestação antiga") and
     ' put back into it ("Incluir em prestação antiga", statement 1 picked in the dialog).
     <Fact>
     Public Sub PrestacaoAntigaIncluirRetirar()
@@ -216,7 +216,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(True, Bd.Escalar(Programa.BaseTestes, "SELECT arquivado FROM recibos WHERE IDRecibo = 'R-50001'"))
     End Sub
 
-    ' J37: Novo > Recibo para companhia: net and amount in words, Confirmar (the agent's next
+    ' Novo > Recibo para companhia: net and amount in words, Confirmar (the agent's next
     ' number), "Proveniente" offered again on the next receipt, printed, then voided.
     <Fact>
     Public Sub ReciboParaCompanhia()
@@ -255,7 +255,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(extenso, Bd.Escalar(Programa.BaseTestes, "SELECT extenso FROM recibosCompanhias WHERE IDRecibo = 2"))
     End Sub
 
-    ' J39: ImportarCompanhia > Configurar > Novo: a delimited model of premiums with its field
+    ' ImportarCompanhia > Configurar > Novo: a delimited model of premiums with its field
     ' grid; then Propriedades (fixed width, one field less), Propriedades with another table, and Apagar.
     <Fact>
     Public Sub ModelosDeImportacao()
@@ -294,7 +294,7 @@ Public Class CaixaPrestacoes
         Assert.Equal({"Quer mesmo apagar o modelo de importação?"}, erros)
     End Sub
 
-    ' J38: Produção > Importação da companhia, a delimited model of premiums and its file: Abrir,
+    ' Produção > Importação da companhia, a delimited model of premiums and its file: Abrir,
     ' Verificar (one is there already), Importar. Without the "i" licence only the first row goes.
     <Fact>
     Public Sub ImportacaoDelimitada()
@@ -376,8 +376,8 @@ Public Class CaixaPrestacoes
         Return r
     End Function
 
-    ' J32 rules: a movement needs a company; an archived one can't be confirmed; when another
-    ' workstation took the proposed number the movement gets the next one, with a warning.
+    ' Cash movement rules: a movement needs a company; an archived one can't be confirmed; when
+    ' another workstation took the proposed number the movement gets the next one, with a warning.
     <Fact>
     Public Sub CaixaRegras()
         Dim erros As New List(Of String)
@@ -403,8 +403,8 @@ Public Class CaixaPrestacoes
         Assert.Equal("Fotocópias", Bd.Escalar(Programa.BaseTestes, "SELECT descricao FROM caixa WHERE IDCompanhia = 'ATL' AND IDCaixa = 3"))
     End Sub
 
-    ' J33 rules: the sheet of another day holds only that day's collections and movements,
-    ' whatever the time the picker holds.
+    ' The cash sheet's rules: the sheet of another day holds only that day's collections and
+    ' movements, whatever the time the picker holds.
     <Fact>
     Public Sub FolhaDeCaixaOutroDia()
         Dim erros As New List(Of String)
@@ -421,8 +421,8 @@ Public Class CaixaPrestacoes
         Assert.Empty(erros)
     End Sub
 
-    ' J34 rules: the next statement's number and documents go by company and series (directos);
-    ' a stamp duty that is not a number zeroes the totals and stops Confirmar.
+    ' The statement's rules: the next statement's number and documents go by company and series
+    ' (directos); a stamp duty that is not a number zeroes the totals and stops Confirmar.
     <Fact>
     Public Sub PrestacaoRegras()
         Dim erros As New List(Of String)
@@ -448,7 +448,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(1, CInt(Bd.Escalar(Programa.BaseTestes, "SELECT COUNT(*) FROM prestacao")))
     End Sub
 
-    ' J35 rules: an archived document is not put into the next statement, and the user is told.
+    ' An archived document is not put into the next statement, and the user is told.
     <Fact>
     Public Sub ProximaPrestacaoArquivado()
         Dim erros As New List(Of String)
@@ -463,7 +463,7 @@ Public Class CaixaPrestacoes
         Assert.Equal(False, Bd.Escalar(Programa.BaseTestes, "SELECT prestacao FROM recibos WHERE IDRecibo = 'R-50001'"))
     End Sub
 
-    ' J36 rules: one document at a time into an old statement; the statement typed must be a
+    ' One document at a time into an old statement; the statement typed must be a
     ' number and exist for that company and series; a document in no statement is not taken out.
     <Fact>
     Public Sub PrestacaoAntigaRegras()
@@ -492,8 +492,8 @@ Public Class CaixaPrestacoes
         Assert.Contains("1 registos não foram actualizados", erros(4))
     End Sub
 
-    ' J37 rules: the agent's IRS comes off the net; text that is not a number leaves the figures;
-    ' a saved receipt is only voided with "Anular este recibo" ticked.
+    ' The company receipt's rules: the agent's IRS comes off the net; text that is not a number
+    ' leaves the figures; a saved receipt is only voided with "Anular este recibo" ticked.
     <Fact>
     Public Sub ReciboParaCompanhiaRegras()
         Dim erros As New List(Of String)
@@ -519,8 +519,8 @@ Public Class CaixaPrestacoes
         Assert.Equal(False, Bd.Escalar(Programa.BaseTestes, "SELECT nulo FROM recibosCompanhias WHERE IDRecibo = 1"))
     End Sub
 
-    ' J38 rules: a fixed-width file; a line of another kind (its condition fails) and a line
-    ' without its keys are left out; leading zeros, implied decimals and a date without
+    ' The import's rules: a fixed-width file; a line of another kind (its condition fails) and a
+    ' line without its keys are left out; leading zeros, implied decimals and a date without
     ' separators; a missing file, and nothing checked to verify.
     <Fact>
     Public Sub ImportacaoFixa()
@@ -565,8 +565,8 @@ Public Class CaixaPrestacoes
         Assert.Equal("PR,123.45,2026-11-11", Bd.Escalar(Programa.BaseTestes, "SELECT CONCAT(campo1, ',', premioTotal, ',', CAST(dtCriacao AS date)) FROM recibos WHERE IDRecibo = 'R-10008'"))
     End Sub
 
-    ' J38 rules: tomadores found by name: a known name takes its number (and is there already), an
-    ' unknown one the agent's next free number.
+    ' The import's rules: tomadores found by name: a known name takes its number (and is there
+    ' already), an unknown one the agent's next free number.
     <Fact>
     Public Sub ImportacaoTomadoresPorNome()
         Dim erros As New List(Of String)
@@ -593,8 +593,8 @@ Public Class CaixaPrestacoes
         Assert.Equal("Ana Rita Costa,Évora", Bd.Escalar(Programa.BaseTestes, "SELECT CONCAT(nome, ',', localidade) FROM entidades WHERE IDEntidade = '5'"))
     End Sub
 
-    ' J39 rules: a model needs a name, and a default file that exists; the preferred model comes
-    ' first in the list.
+    ' The import models' rules: a model needs a name, and a default file that exists; the preferred
+    ' model comes first in the list.
     <Fact>
     Public Sub ModelosRegras()
         Dim erros As New List(Of String)

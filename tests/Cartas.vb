@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' J44: letters from a list through the letters wizard (mailMerge) and Word's mail merge.
+' Letters from a list through the letters wizard (mailMerge) and Word's mail merge.
 Public Class Cartas
     Implements IDisposable
 

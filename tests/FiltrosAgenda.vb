@@ -3,7 +3,7 @@ Imports Xunit
 Imports seguros.recursos
 Imports Op = seguros.recursos.filtroUso.Operadores
 
-' Issue 14, jobs J49-J56: the filters of the list windows, the filters panel and the agenda, run
+' The filters of the list windows, the filters panel and the agenda, run
 ' as the user runs them from the main window, the list's Filtro tab and the agenda window.
 Public Class FiltrosAgenda
     Implements IDisposable
@@ -116,7 +116,7 @@ Public Class FiltrosAgenda
 
 #End Region
 
-    ' J49: a filter of each kind of condition, saved, run, and read back through filtros_select.
+    ' A filter of each kind of condition, saved, run, and read back through filtros_select.
     <Fact>
     Public Sub FiltroConstruidoGuardadoEExecutado()
         Dim erros As New List(Of String), perguntas As New List(Of String)
@@ -154,7 +154,7 @@ Public Class FiltrosAgenda
         Assert.Equal({"8 3 a 0", "14 6 100 2", "5 8 Hoje - 6 0", "26 1 Não 0", "30 9  0"}, linhasRelidas)
     End Sub
 
-    ' J49 rules: "ou" between lines, "começa por" against "contém", IS NOT NULL, an invalid
+    ' The filter's rules: "ou" between lines, "começa por" against "contém", IS NOT NULL, an invalid
     ' number refused, a name required to save, and a saved filter saved again keeps its own id.
     <Fact>
     Public Sub FiltroRegras()
@@ -214,7 +214,7 @@ Public Class FiltrosAgenda
         Assert.Equal(1, linhasDepois)
     End Sub
 
-    ' J50: the filters panel opens a saved filter, opens it in a new window, edits it, refreshes,
+    ' The filters panel opens a saved filter, opens it in a new window, edits it, refreshes,
     ' expands and collapses, and keeps its width while hidden.
     <Fact>
     Public Sub PainelDeFiltros()
@@ -266,7 +266,7 @@ Public Class FiltrosAgenda
         Assert.Equal(300, largura)
     End Sub
 
-    ' J51: "Definir como inicial" makes the filter the one the list opens with, and clears it on
+    ' "Definir como inicial" makes the filter the one the list opens with, and clears it on
     ' the window's other filters; "Retirar como inicial" leaves the window without one.
     <Fact>
     Public Sub FiltroInicial()
@@ -295,7 +295,7 @@ Public Class FiltrosAgenda
         Assert.StartsWith("Registos dos últimos 20 dias", abreSem)
     End Sub
 
-    ' J52, J53: "Incluir na agenda" and "Retirar da agenda" switch the schedule; Apagar asks first
+    ' "Incluir na agenda" and "Retirar da agenda" switch the schedule; Apagar asks first
     ' (No keeps the filter), warns when the filter is a system one and takes the filter's lines.
     <Fact>
     Public Sub AgendarEApagarFiltro()
@@ -346,7 +346,7 @@ Public Class FiltrosAgenda
         a.lvLista.Items.Cast(Of ListViewItem).First(Function(i) i.Text = nome).Selected = True
     End Sub
 
-    ' J54: the agenda lists the scheduled filters that have records, with their counts; Abrir
+    ' The agenda lists the scheduled filters that have records, with their counts; Abrir
     ' opens the filtered list, Actualizar counts again, "Retirar da agenda" and Apagar act on the
     ' selected filter.
     <Fact>
@@ -388,7 +388,7 @@ Public Class FiltrosAgenda
         Assert.True(apagado)
     End Sub
 
-    ' J55: at sign-in the agenda counts the scheduled filters and shows the notice; its tick boxes
+    ' At sign-in the agenda counts the scheduled filters and shows the notice; its tick boxes
     ' and the Agenda menu switch the check and the notices; the timer runs every TempoFiltros
     ' minutes (at least 10), and AgendaInicial = 0 starts with the check off.
     <Fact>
@@ -452,7 +452,7 @@ Public Class FiltrosAgenda
         Assert.False(avisoSemAgendaInicial)
     End Sub
 
-    ' J55 rule: a scheduled filter that asks for a value ("?...") cannot be counted by the agenda,
+    ' A scheduled filter that asks for a value ("?...") cannot be counted by the agenda,
     ' which says so instead of opening.
     <Fact>
     Public Sub AgendaRecusaFiltroComParametro()
@@ -467,7 +467,7 @@ Public Class FiltrosAgenda
         Assert.Equal({"Erro: Existe pelo menos um filtro com parâmetros | Os filtros para agenda não podem conter parâmetros | Ver detalhe | Fechar"}, erros)
     End Sub
 
-    ' J56: "Restaurar filtros" puts back the system filters (a deleted one included) from
+    ' "Restaurar filtros" puts back the system filters (a deleted one included) from
     ' script/filtros.sql and keeps the user's own.
     <Fact>
     Public Sub RestaurarFiltros()

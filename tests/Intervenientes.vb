@@ -3,7 +3,7 @@ Imports Xunit
 Imports seguros.ArmazemIDs
 Imports seguros.fichas
 
-' Jobs J9-J18: tomadores, credores, sinistrados and their contacts and documents, the contact lists,
+' Tomadores, credores, sinistrados and their contacts and documents, the contact lists,
 ' the full client file, and the configuration registers (agentes, companhias, ramos, the ramo
 ' transformations and the auxiliary tables), run through the program's menus, lists and cards.
 Public Class Intervenientes
@@ -131,10 +131,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J9 tomadores/segurados
+    ' Tomadores/segurados
 
     <Fact>
-    Public Sub J9_TomadorNovoGravadoComContactosEDocumentosEReaberto()
+    Public Sub TomadorNovoGravadoComContactosEDocumentosEReaberto()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             Dim lt As seguros.Lista = AbrirLista(p, p.menuEntidades)
@@ -170,7 +170,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J9_FichaDoTomadorValidaEDesfazTudoQuandoUmDetalheFalha()
+    Public Sub FichaDoTomadorValidaEDesfazTudoQuandoUmDetalheFalha()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             p.miNovoSegurado.PerformClick()
@@ -215,7 +215,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J9_EncontraOMaximoEUmNumeroVazio()
+    Public Sub EncontraOMaximoEUmNumeroVazio()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             p.miNovoSegurado.PerformClick()
@@ -239,7 +239,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J9_DocumentosNoRepositorioDoAgente()
+    Public Sub DocumentosNoRepositorioDoAgente()
         Dim origem As String = IO.Path.Combine(Pasta, "origem")
         Dim destino As String = IO.Path.Combine(Pasta, "destino")
         IO.Directory.CreateDirectory(origem)
@@ -297,10 +297,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J10 credores, J11 sinistrados
+    ' Credores, sinistrados
 
     <Fact>
-    Public Sub J10_CredorNovoComContactosEDocumentos()
+    Public Sub CredorNovoComContactosEDocumentos()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             AbrirLista(p, p.menuCredores, "SF|BN").btPropriedades.PerformClick()
@@ -318,7 +318,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J11_SinistradoNovoComContactosEDocumentos()
+    Public Sub SinistradoNovoComContactosEDocumentos()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             p.miNovoSinistrado.PerformClick()
@@ -335,10 +335,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J12 contact lists
+    ' Contact lists
 
     <Fact>
-    Public Sub J12_ListasDeContactosAbremAFichaDoDono()
+    Public Sub ListasDeContactosAbremAFichaDoDono()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             Dim menus As New Dictionary(Of MenuItem, String) From {
@@ -366,10 +366,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J13 full client file
+    ' Full client file
 
     <Fact>
-    Public Sub J13_CadastroCompletoComTotaisESeccoes()
+    Public Sub CadastroCompletoComTotaisESeccoes()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             AbrirLista(p, p.menuEntidades, "SF|1").miCadastro.PerformClick()
@@ -402,7 +402,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J13_AccoesNasSeccoesDoCadastro()
+    Public Sub AccoesNasSeccoesDoCadastro()
         Dim ficheiro As String = IO.Path.Combine(Pasta, "cadastro.txt")
         IO.Directory.CreateDirectory(Pasta)
         IO.File.Delete(ficheiro)
@@ -464,10 +464,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J14 agentes, J15 companhias, J16 ramos
+    ' Agentes, companhias, ramos
 
     <Fact>
-    Public Sub J14_AgenteComPastaDoRepositorioEIRS()
+    Public Sub AgenteComPastaDoRepositorioEIRS()
         Dim nova As String = IO.Path.Combine(Pasta, "documentos")
         IO.Directory.CreateDirectory(nova)
         Dim erros As New List(Of String)
@@ -497,7 +497,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J15_CompanhiaComContactos()
+    Public Sub CompanhiaComContactos()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             AbrirLista(p, p.menuCompanhias, "SF|ATL").btPropriedades.PerformClick()
@@ -520,7 +520,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J16_RamoComCaracteristicas()
+    Public Sub RamoComCaracteristicas()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             Dim lt As seguros.Lista = AbrirLista(p, p.menuRamos)
@@ -560,10 +560,10 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J17 ramo transformations
+    ' Ramo transformations
 
     <Fact>
-    Public Sub J17_RamoCopiadoDuplicadoERenumerado()
+    Public Sub RamoCopiadoDuplicadoERenumerado()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             Dim lt As seguros.Lista = AbrirLista(p, p.menuRamos, "SF|ATL|MRH")
@@ -617,7 +617,7 @@ Public Class Intervenientes
     End Sub
 
     '---------------------------------------------------------------------------------------------
-    ' J18 auxiliary tables
+    ' Auxiliary tables
 
     Private Shared ReadOnly TabelasAuxiliares As String() = {
         "caixasTipos", "cobrancasTipos", "colaboradoresTipos", "credoresTipos", "entidadesTipos", "estornosTipos",
@@ -626,7 +626,7 @@ Public Class Intervenientes
         "motivosParticipacoes", "duracoes", "pagamentos", "actividades"}
 
     <Fact>
-    Public Sub J18_CadaTabelaAuxiliarEditadaEGravada()
+    Public Sub CadaTabelaAuxiliarEditadaEGravada()
         Dim erros As New List(Of String)
         Dim vistas As New List(Of String)
         Programa.Sessao(Sub(p)
@@ -657,7 +657,7 @@ Public Class Intervenientes
     End Sub
 
     <Fact>
-    Public Sub J18_LinhaInvalidaNaoSeGravaEAlteracoesRecusadasPerdemSe()
+    Public Sub LinhaInvalidaNaoSeGravaEAlteracoesRecusadasPerdemSe()
         Dim erros As New List(Of String)
         Programa.Sessao(Sub(p)
                             p.menuTabelas.PerformClick()

@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Issue 13, jobs J40 and J45-J48: the joint analysis, and the tools of the list windows (export
-' as text, search and sort, "Deste ... quero ver", delete), run from the main window's menus.
+' The joint analysis, and the tools of the list windows (export as text, search and sort,
+' "Deste ... quero ver", delete), run from the main window's menus.
 Public Class ListasFerramentas
     Implements IDisposable
 
@@ -70,7 +70,7 @@ Public Class ListasFerramentas
 
 #End Region
 
-    ' J40: company, ramo and policy reach the report chooser of the joint analysis as a selection
+    ' Company, ramo and policy reach the report chooser of the joint analysis as a selection
     ' formula, with the fields it names.
     <Fact>
     Public Sub AnaliseConjuntaLevaSeleccaoAoRelatorio()
@@ -101,8 +101,8 @@ Public Class ListasFerramentas
         Assert.Equal({"apolices.IDAgente", "companhias.IDCompanhia", "ramos.IDRamo", "apolices.IDApolice"}, campos)
     End Sub
 
-    ' J40 rules: without the "a" licence module the extended filters (tomador, dates) are refused;
-    ' a policy needs company and ramo and must exist; a bad date is named.
+    ' The joint analysis's rules: without the "a" licence module the extended filters (tomador,
+    ' dates) are refused; a policy needs company and ramo and must exist; a bad date is named.
     <Fact>
     Public Sub AnaliseConjuntaRecusas()
         Dim erros As New List(Of String), chooser As Integer
@@ -150,7 +150,7 @@ Public Class ListasFerramentas
         Assert.Equal(0, chooser)
     End Sub
 
-    ' J45: "Exportar como texto" writes the list's columns and rows, separated by the system list
+    ' "Exportar como texto" writes the list's columns and rows, separated by the system list
     ' separator, to the file chosen in the save dialog.
     <Fact>
     Public Sub ExportarListaComoTexto()
@@ -174,7 +174,7 @@ Public Class ListasFerramentas
         IO.File.Delete(ficheiro)
     End Sub
 
-    ' J45 from the tomador's full file (Cadastro): the section's list is exported the same way,
+    ' Export from the tomador's full file (Cadastro): the section's list is exported the same way,
     ' its totals rows included.
     <Fact>
     Public Sub ExportarDoCadastro()
@@ -200,7 +200,7 @@ Public Class ListasFerramentas
         IO.File.Delete(ficheiro)
     End Sub
 
-    ' J46: the search box finds the first row holding the text (in one column or in all, with the
+    ' The search box finds the first row holding the text (in one column or in all, with the
     ' button or Enter) and says so when none does; a header click sorts by that column, and a second
     ' click reverses it.
     <Fact>
@@ -236,7 +236,7 @@ Public Class ListasFerramentas
         Assert.Equal({"Lisboa", "Faro", "Braga", "Aveiro"}, aoContrario)
     End Sub
 
-    ' J47: "Deste ... quero ver" opens, for each kind the menu offers, the related list filtered by
+    ' "Deste ... quero ver" opens, for each kind the menu offers, the related list filtered by
     ' the selected record's keys and named after it; with nothing selected it asks for a record.
     <Fact>
     Public Sub DesteQueroVer()
@@ -296,7 +296,7 @@ Public Class ListasFerramentas
             "Cobranças: CobrancaSinistros | Cobranças de S-10001   1 registo(s) | @IDRamo=AUT @IDCompanhia=ATL @IDApolice=AU-1001 @IDSinistro=S-10001"}, abertas)
     End Sub
 
-    ' J48: Apagar deletes the selected records after a confirmation, one DELETE each (built by the
+    ' Apagar deletes the selected records after a confirmation, one DELETE each (built by the
     ' record's IDs, a procedure for collaborators), each one audited; a record that another names
     ' is refused with the program's message and keeps its own rows, one deleted takes its contacts
     ' and documents with it; a record already gone is counted and reported; No deletes nothing;
@@ -305,7 +305,7 @@ Public Class ListasFerramentas
     Public Sub ApagarRegistosSeleccionados()
         Dim erros As New List(Of String), perguntas As New List(Of String)
         Dim tomadores, colaboradores, auditoria, tomadoresComNao As List(Of String), contactosApagam As Boolean
-        ' Set up as the collaborator card (J57) saves it: the administrator logs his actions, and
+        ' Set up as the collaborator card saves it: the administrator logs his actions, and
         ' there is a second collaborator to delete; a tomador with only a contact and a document,
         ' and a sinistrado that no claim notice names.
         Bd.Executar(Programa.BaseTestes, "UPDATE colaboradores SET registarAccoes = 1 WHERE IDColaborador = 'ADM'")

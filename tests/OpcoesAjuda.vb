@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports Xunit
 
-' J61, J69-J76: the general options, the workspace (Novo, windows, toolbar, tips), help, links
+' The general options, the workspace (Novo, windows, toolbar, tips), help, links
 ' and About, and a card's last user.
 Public Class OpcoesAjuda
 
@@ -14,7 +14,7 @@ Public Class OpcoesAjuda
     End Sub
 
     <Fact>
-    Public Sub J69_NovoAbreUmaFichaEmBrancoDeCadaTipoEORecorda()
+    Public Sub NovoAbreUmaFichaEmBrancoDeCadaTipoEORecorda()
         Dim erros As New List(Of String)
         Dim abertas As New List(Of String)
         Dim repetida As String = Nothing, dica As String = Nothing
@@ -56,7 +56,7 @@ Public Class OpcoesAjuda
     ' The options are written to the registry; the interval and new windows apply at once, the
     ' toolbar and filters panel at the next sign-in, and the dialog shows them when opened again.
     <Fact>
-    Public Sub J61_OpcoesGeraisGravadasEAplicadas()
+    Public Sub OpcoesGeraisGravadasEAplicadas()
         Dim erros As New List(Of String)
         Dim vistas As New List(Of String)
         Dim listas As Integer, intervalo As Integer, barra As Boolean, filtros As Boolean
@@ -111,7 +111,7 @@ Public Class OpcoesAjuda
 
     ' Tile, cascade and close all on the list windows; the toolbar shown and hidden.
     <Fact>
-    Public Sub J70_J71_JanelasAlinhadasFechadasEBarra()
+    Public Sub JanelasAlinhadasFechadasEBarra()
         Dim erros As New List(Of String)
         Dim posicoes As New List(Of String)
         Dim restantes As Integer, barra As New List(Of Boolean)
@@ -165,7 +165,7 @@ Public Class OpcoesAjuda
 
     ' Title, version, copyright and description from the assembly; the terms link.
     <Fact>
-    Public Sub J75_Sobre()
+    Public Sub Sobre()
         Dim erros As New List(Of String)
         Dim textos As New List(Of String)
         Programa.Sessao(Sub(p)
@@ -192,7 +192,7 @@ Public Class OpcoesAjuda
     ' it cannot; ShowHelp(control, file, Topic, page), every Ajuda button, is a stub that does
     ' nothing.
     <Fact>
-    Public Sub J73_AjudaEntregueAoLeitorDoMono()
+    Public Sub AjudaEntregueAoLeitorDoMono()
         Dim registo As String = Abridor()
         Dim erros As New List(Of String)
         Dim pasta As String = Application.StartupPath & "/"
@@ -225,7 +225,7 @@ Public Class OpcoesAjuda
     ' The tips window: a tip at once and another on each tick of its 15 s clock, the hints the
     ' windows give, its place and size saved on closing and its place taken again on opening.
     <Fact>
-    Public Sub J72_DicasRodamRecebemDicasDasJanelasEGuardamOLugar()
+    Public Sub DicasRodamRecebemDicasDasJanelasEGuardamOLugar()
         Registo.Apagar("DicasX", "DicasY", "DicasW", "DicasH")
         Dim erros As New List(Of String)
         Dim vistos As New List(Of String)
@@ -262,7 +262,7 @@ Public Class OpcoesAjuda
     ' "Último Utilizador" on a card shows who changed the record and when, as the row holds them;
     ' on a blank card, nobody and now.
     <Fact>
-    Public Sub J76_UltimoUtilizadorDaFicha()
+    Public Sub UltimoUtilizadorDaFicha()
         Dim quando As New Date(2025, 3, 4, 5, 6, 7)
         Bd.Executar(Programa.BaseTestes, "UPDATE entidades SET utilizador = N'Marta Gomes', dtAlteracao = '2025-03-04 05:06:07' WHERE IDAgente = 'SF' AND IDEntidade = '2'")
         Dim erros As New List(Of String)

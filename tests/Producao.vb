@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports seguros.Quaritix
 
-' Issue 10 (jobs J19-J25): proposals, policies, certificates.
+' Proposals, policies, certificates.
 Public Class Producao
 
     ' The card or window of type T that the program opened inside its main window.
@@ -86,7 +86,7 @@ Public Class Producao
         t.Rows.Add(r)
     End Sub
 
-    ' J19: a new proposal from the list's Novo, with the tomador's address copied by "Morada de
+    ' A new proposal from the list's Novo, with the tomador's address copied by "Morada de
     ' cobrança" and a certificate; the list and the card show it again. Without a tomador neither
     ' the address button nor Confirmar goes on.
     <Fact>
@@ -118,7 +118,7 @@ Public Class Producao
         Assert.Equal("Actualizar|Avenida Central, 40|1", visto)
     End Sub
 
-    ' J20: "Converter" on the proposal's card approves it as a new policy (with its certificate);
+    ' "Converter" on the proposal's card approves it as a new policy (with its certificate);
     ' the approved list opens the approval again, its policy number locked, and saves a change.
     <Fact>
     Public Sub AprovarConverteAPropostaEmApolice()
@@ -154,7 +154,7 @@ Public Class Producao
         Assert.Empty(erros)
     End Sub
 
-    ' J20's rules: a policy number already in use stops the approval with the server's key error
+    ' Approval rules: a policy number already in use stops the approval with the server's key error
     ' and leaves the proposal as it was; an archived (rejected) proposal is not approved again.
     <Fact>
     Public Sub AprovarRecusaNumeroEmUsoEPropostaArquivada()
@@ -183,7 +183,7 @@ Public Class Producao
         Assert.Equal("0", Valor("SELECT COUNT(*) FROM apolices WHERE IDApolice='AU-9002'"))
     End Sub
 
-    ' J21: "Reprovar" on the proposal's card; the rejection archives the proposal, shows in the
+    ' "Reprovar" on the proposal's card; the rejection archives the proposal, shows in the
     ' rejected list, and deleting it there brings the proposal back.
     <Fact>
     Public Sub ReprovarArquivaAPropostaEApagarDesarquiva()
@@ -211,7 +211,7 @@ Public Class Producao
         Assert.Equal(1, erros.Count)
     End Sub
 
-    ' J22: a new policy from the list's Novo with the tomador's address and a certificate, and an
+    ' A new policy from the list's Novo with the tomador's address and a certificate, and an
     ' existing one changed with another certificate; card and grid are saved together.
     <Fact>
     Public Sub ApoliceNovaEAlteradaComCertificados()
@@ -237,7 +237,7 @@ Public Class Producao
         Assert.Equal("Alterada/C-2", Valor("SELECT CONCAT(a.observacoes,'/',GROUP_CONCAT(c.IDCertificado)) FROM apolices a JOIN apolicesCertificados c ON c.IDApolice = a.IDApolice WHERE a.IDApolice='AU-1001' GROUP BY a.observacoes"))
     End Sub
 
-    ' J23: "Rescindir" on the policy's card; the rescission archives the policy and shows in the
+    ' "Rescindir" on the policy's card; the rescission archives the policy and shows in the
     ' rescinded list.
     <Fact>
     Public Sub RescindirArquivaAApolice()
@@ -278,7 +278,7 @@ Public Class Producao
         tm.Stop()
     End Sub
 
-    ' J24: "Transforma" renumbers a policy (its receipts and claims follow), duplicates it (the
+    ' "Transforma" renumbers a policy (its receipts and claims follow), duplicates it (the
     ' copy keeps no receipts) and copies it to another company (which gets the ramo); a duplicate
     ' without a number is refused.
     <Fact>
@@ -296,7 +296,7 @@ Public Class Producao
         Assert.Equal("Automóvel", Valor("SELECT nome FROM ramos WHERE IDCompanhia='MUT' AND IDRamo='AUT'"))
     End Sub
 
-    ' J25: the certificate lists of proposals and of policies (from the menu, and a policy's from
+    ' The certificate lists of proposals and of policies (from the menu, and a policy's from
     ' "Certificados" in the list's related records) name the proposal or policy and the
     ' certificate; Propriedades opens the card.
     <Fact>

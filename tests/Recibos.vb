@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports seguros.Quaritix
 
-' Issue 11 (jobs J26-J31): receipts, collections, returns, claim reports.
+' Receipts, collections, returns, claim reports.
 Public Class Recibos
 
     ' Types the receipt's keys in the order of the card (number, company, ramo, policy) and leaves.
@@ -46,7 +46,7 @@ Public Class Recibos
         Producao.Clicar(lt.btFiltrar)
     End Sub
 
-    ' J26: a new premium from the list's Novo: the tomador comes from the policy, the commission
+    ' A new premium from the list's Novo: the tomador comes from the policy, the commission
     ' total follows each commission typed, the barcode and a document are kept; the list shows its
     ' debt and last collection from the views.
     <Fact>
@@ -82,7 +82,7 @@ Public Class Recibos
         Assert.Equal("ADI/120/12.5/9000100090001/1/Aviso", Valor("SELECT CONCAT(r.IDTipoRecibo,'/',r.premioTotal,'/',r.comissaoAngariacao + r.comissaoCobranca,'/',r.codBarras,'/',r.IDEntidade,'/',d.nome) FROM recibos r JOIN recibosDocumentos d ON d.IDRecibo = r.IDRecibo WHERE r.IDRecibo='R-90001'"))
     End Sub
 
-    ' J27: a new refund from the Novo menu, saved and opened again from the list.
+    ' A new refund from the Novo menu, saved and opened again from the list.
     <Fact>
     Public Sub EstornoNovo()
         Programa.NovaBaseTestes()
@@ -104,7 +104,7 @@ Public Class Recibos
         Assert.Equal("30/2/EST", Valor("SELECT CONCAT(premioTotal,'/',IDEntidade,'/',IDTipoEstorno) FROM estornos WHERE IDEstorno='E-90001'"))
     End Sub
 
-    ' J28: a new claim receipt tied to a claim report; "Ver ficha da participação" opens that report
+    ' A new claim receipt tied to a claim report; "Ver ficha da participação" opens that report
     ' (and asks for one when none is given), "Lista de participações" opens their list.
     <Fact>
     Public Sub SinistroNovoComParticipacao()
@@ -139,7 +139,7 @@ Public Class Recibos
         Return c.txIDCodigo.Text & "|" & c.txIDApolice.Text & "|" & c.cbIDCobranca.Text & "|" & If(c.txValor.Text = "", "", CStr(CDbl(c.txValor.Text))) & "|" & c.lbTomador.Text & "|" & c.pModo.ToString
     End Function
 
-    ' J29: "Cobrar" on the premium's card proposes collection 1 for what is owed; a second one is
+    ' "Cobrar" on the premium's card proposes collection 1 for what is owed; a second one is
     ' found by scanning the receipt's barcode; the debt view then shows the receipt paid; an
     ' existing collection opens from its list and is changed, "Ver ficha" opens the receipt; the
     ' three lists show them, and the
@@ -196,8 +196,8 @@ Public Class Recibos
         Application.DoEvents()
     End Sub
 
-    ' J29's lookups: an unknown barcode is reported and leaves a blank card; a refund of a rescinded
-    ' policy (the user is warned and may go on) and a claim receipt are collected in full.
+    ' Collection lookups: an unknown barcode is reported and leaves a blank card; a refund of a
+    ' rescinded policy (the user is warned and may go on) and a claim receipt are collected in full.
     <Fact>
     Public Sub CobrarEstornoESinistroEDocumentoDesconhecido()
         Programa.NovaBaseTestes()
@@ -230,7 +230,7 @@ Public Class Recibos
         Assert.Equal("0", Valor("SELECT divida FROM v_sinistrosDivida WHERE IDSinistro='S-20001'"))
     End Sub
 
-    ' J30: "Devolver" on the premium's and claim receipt's cards, and Novo > Devolução with the
+    ' "Devolver" on the premium's and claim receipt's cards, and Novo > Devolução with the
     ' document switched to Estorno, return them to the company: each is archived (its card can no
     ' longer be saved) and shows in its returns list, which opens the return again ("Ver ficha"
     ' then opens the receipt).
@@ -272,7 +272,7 @@ Public Class Recibos
         Assert.Equal("FPG/1/1/1", Valor("SELECT CONCAT(d.IDMotivoDevolucao,'/',r.arquivado,'/',(SELECT arquivado FROM estornos WHERE IDEstorno='E-10001'),'/',(SELECT arquivado FROM sinistros WHERE IDSinistro='S-10001')) FROM recibosDevolucoes d JOIN recibos r ON r.IDRecibo = d.IDRecibo WHERE d.IDRecibo='R-30001'"))
     End Sub
 
-    ' J31: a new claim report with an injured party and a document, listed under "sinistrados em
+    ' A new claim report with an injured party and a document, listed under "sinistrados em
     ' participações" and opened again with its grid.
     <Fact>
     Public Sub ParticipacaoNovaComSinistrados()

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' J41-J43: printing through the report chooser into the report window, the maintenance of the
+' Printing through the report chooser into the report window, the maintenance of the
 ' report definitions and the restore of the system reports.
 Public Class Relatorios
 
@@ -96,7 +96,7 @@ Public Class Relatorios
         Assert.Contains(erros, Function(e) e.StartsWith("Erro") AndAlso e.Contains("Escolheu campos do filtro que não existem no relatório."))
     End Sub
 
-    ' J42: Novo, Propriedades and Apagar in the chooser's Configurar menu; a system report stays.
+    ' Novo, Propriedades and Apagar in the chooser's Configurar menu; a system report stays.
     <Fact>
     Public Sub ManterDefinicoesDeRelatorios()
         Programa.Configurar(Programa.BaseTestes)
@@ -149,7 +149,7 @@ Public Class Relatorios
         Assert.Contains("Tomadores/segurados", depoisApagar)
     End Sub
 
-    ' J43: the system reports come back from script/relatorios.sql with the chosen folder; the
+    ' The system reports come back from script/relatorios.sql with the chosen folder; the
     ' user's own reports stay.
     <Fact>
     Public Sub RestaurarRelatoriosDeSistema()

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' J57-J60: collaborators, permission groups and the audit, through Configurações > Intervenientes.
+' Collaborators, permission groups and the audit, through Configurações > Intervenientes.
 Public Class Utilizadores
     Implements IClassFixture(Of Utilizadores.Base)
 
@@ -26,7 +26,7 @@ Public Class Utilizadores
         End Sub
     End Class
 
-    ' J57: a new collaborator with a password and a group, changed (name and groups, the password
+    ' A new collaborator with a password and a group, changed (name and groups, the password
     ' kept) and deleted from the list.
     <Fact>
     Public Sub ColaboradorCriadoAlteradoEApagado()
@@ -63,7 +63,7 @@ Public Class Utilizadores
         Assert.Equal({"Novo colaborador|abc|1|OPS", "Novo colaborador|OPS", "Outro nome|abc|1|ADM", "||"}, lido.ToArray)
     End Sub
 
-    ' J57: the card refuses a collaborator without a name and a password typed differently twice;
+    ' The card refuses a collaborator without a name and a password typed differently twice;
     ' nothing is written.
     <Fact>
     Public Sub ColaboradorInvalidoNaoEGravado()
@@ -84,7 +84,7 @@ Public Class Utilizadores
         Assert.Equal("||", Linha("MAU"))
     End Sub
 
-    ' J58: a new group with the first bit of each area (see, create, delete), then changed through
+    ' A new group with the first bit of each area (see, create, delete), then changed through
     ' grupos_update to every other bit; the card shows what was saved. Each of the 57 bits differs
     ' from its area's other two in one of the saves at least.
     <Fact>
@@ -118,7 +118,7 @@ Public Class Utilizadores
         Assert.Equal(criado, mostrado)
     End Sub
 
-    ' J58: what a user may open and save is what his active groups allow; a user whose only group
+    ' What a user may open and save is what his active groups allow; a user whose only group
     ' is inactive can't sign in.
     <Fact>
     Public Sub GruposDecidemOQueOColaboradorAbreEGrava()
@@ -139,7 +139,7 @@ Public Class Utilizadores
         Assert.Equal(New Object() {True, False, False, True, False, False, True, False, False}, visto.ToArray)
     End Sub
 
-    ' J59, J60: once a collaborator logs his actions, saving a group writes an audit row that the
+    ' Once a collaborator logs his actions, saving a group writes an audit row that the
     ' Auditoria list shows; Apagar there empties the log.
     <Fact>
     Public Sub AuditoriaRegistaEApaga()
