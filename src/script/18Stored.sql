@@ -1,5 +1,5 @@
--- cadastro: the account of one policyholder (cadastro.5.vb mChamarCadastro, ExecuteReader; the
--- first row is read by name in Cadastro.4.vb preencherInformacao). One row: the entity's card
+-- cadastro: the account of one policyholder (Cadastro.Eventos.vb mChamarCadastro, ExecuteReader; the
+-- first row is read by name in Cadastro.Seccoes.vb preencherInformacao). One row: the entity's card
 -- data and its money totals, leaving out documents returned to the company:
 --   premios              = premium receipts (premioTotal)
 --   estornosSinistros    = refunds + claim receipts owed to the client (premioTotal)

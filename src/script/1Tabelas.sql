@@ -1202,7 +1202,7 @@ CREATE TABLE sinistrosTipos (
 -- Foreign keys. Rows that belong to one record alone (contacts, documents, certificates, a
 -- rescission, approval or rejection, a filter's lines, an import model's fields, a statement's
 -- lines, a claim notice's injured parties, group memberships) go with it: the program deletes only
--- the record itself (Funcoes.apagaRegistoGeral, principal.5.vb). A record that another names (an
+-- the record itself (Funcoes.apagaRegistoGeral, Principal.BarraEFiltros.vb). A record that another names (an
 -- agent, a company, a ramo, a party, a policy or proposal, a receipt, a cash entry) can't be
 -- deleted while it is named, and BD.Consultar shows the server's refusal as the program's message.
 -- The keys that ramos_alterarCod and apolices_alterarCod change follow the ramo and the policy

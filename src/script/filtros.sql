@@ -8,7 +8,7 @@
 -- IDOrdem: 0 none, 1 ascending, 2 descending. A filtered list selects only the library's
 -- obligatory fields plus the fields of its lines, so each filter lists the columns to show.
 -- A text starting with "?" is asked for when the filter runs; the initial filters ask nothing.
--- "Restaurar filtros" (principal.5.vb) runs this file after DELETE FROM filtros WHERE sistema = 1.
+-- "Restaurar filtros" (Principal.BarraEFiltros.vb) runs this file after DELETE FROM filtros WHERE sistema = 1.
 
 DECLARE @IDFiltro bigint
 
