@@ -255,26 +255,24 @@ Public Class Funcoes
         ' A,B,C,D with from=0 and to=2 give B,C,A,D. A to beyond the last row appends.
         If [to] < 0 Then Return
 
-        Dim dtTableAux As DataTable = New DataTable
-        dtTableAux = dtTabelaAux
-        Dim drRowNovaAux As DataRow = dtTableAux.NewRow
+        Dim drRowNovaAux As DataRow = dtTabelaAux.NewRow
         Dim drLinhaAux As DataRow
         Dim itIndiceAux As Integer
 
         REM clone a row, insert it in the location of "to" remove the row
         REM at "from" and update the table.
         REM primeiro coloco os valores num buffer
-        drLinhaAux = dtTableAux.Rows(from)
-        For itIndiceAux = 0 To dtTableAux.Columns.Count - 1
+        drLinhaAux = dtTabelaAux.Rows(from)
+        For itIndiceAux = 0 To dtTabelaAux.Columns.Count - 1
             REM insiro esses mesmos valores na nova linha. [from]
             drRowNovaAux(itIndiceAux) = drLinhaAux(itIndiceAux)
         Next
         REM removo o registo antigo [from]
-        dtTableAux.Rows.RemoveAt(from)
+        dtTabelaAux.Rows.RemoveAt(from)
         REM adiciono a nova linha. [to]
-        dtTableAux.Rows.InsertAt(drRowNovaAux, [to])
+        dtTabelaAux.Rows.InsertAt(drRowNovaAux, [to])
         REM actualiza o datatable
-        dtTableAux.AcceptChanges()
+        dtTabelaAux.AcceptChanges()
     End Sub
 
     REM Abre o help do produto numa pagina
