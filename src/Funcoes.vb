@@ -1186,28 +1186,16 @@ Public Class Funcoes
             .FileName = pPastaRepositorio & stNomeFicheiroAux.Trim()
         End With
 
-        REM Tenta abrir o ficheiro e recebe o boleano que indica se foi aberto
-        Dim blAberto As Boolean
-
+        REM Tenta abrir o ficheiro
         Try
             ' Start returns False when the file went to an application already running, which
             ' opened it too, so only an exception counts as a failure.
             prProcessoAux.Start()
-            blAberto = True
         Catch ex As Exception
             Apoio.Erro.mMostrar(AssemblyInfo.Title, _
             "Erro ao tentar abrir o ficheiro " & pPastaRepositorio & stNomeFicheiroAux.Trim(), _
             ex.Message, Apoio.Erro.IconCaixa.Erro)
-            Exit Sub
         End Try
-
-        REM Caso haja erro ao tentar abrir
-        If blAberto = False Then
-            Apoio.Erro.mMostrar(AssemblyInfo.Title, _
-            "Erro ao tentar abrir o ficheiro " & pPastaRepositorio & stNomeFicheiroAux.Trim(), _
-            "Talvez não tenha permissões para tal", Apoio.Erro.IconCaixa.Erro)
-            Exit Sub
-        End If
     End Sub
     REM importa um ficheiro
     REM recebe o nome do ficheiro e devolve o nome do novo no final
