@@ -335,8 +335,7 @@ Public Class QuaritixComboBox
 
     ''' <summary>
     ''' The same typed text is tried against both fields, and a given key against the first, joined
-    ''' by OR. Any extra filter is ANDed
-    ''' outside the parentheses. An empty string is returned when neither field can take the text,
+    ''' by OR. Any extra filter is ANDed outside the parentheses. An empty string is returned when neither field can take the text,
     ''' for example when both are integer fields and the text is not numeric.
     ''' </summary>
     Private Function fazWhere(Optional ByVal ojChaveAux As Object = Nothing) As String

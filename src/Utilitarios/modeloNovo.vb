@@ -310,8 +310,8 @@ Public Class modeloNovo
             '-------------------------------------------------------------------
             If Me.chPreferencial.Checked Then
                 ' This UPDATE clears preferencial on the shared templates and on the current
-                ' agent's private ones. It runs inside the save
-                ' transaction, so a later rollback restores the previous preferred template.
+                ' agent's private ones. It runs inside the save transaction, so a later rollback
+                ' restores the previous preferred template.
                 Dim stSQL As String = "UPDATE modelosImportacao " & _
                                       "SET preferencial = 0 " & _
                                       "WHERE (IDAgente IS NULL OR IDAgente = @PIDAgente)"

@@ -547,8 +547,7 @@ Partial Public Class filtroUso
             .tipo = SqlDbType.Money
             .alinhamento = HorizontalAlignment.Right
             ' A LEFT OUTER JOIN keeps receipts without a row in v_premiosDivida, leaving divida
-            ' NULL for them whenever this column is part of the
-            ' query.
+            ' NULL for them whenever this column is part of the query.
             .fromSQL = "LEFT OUTER JOIN v_premiosDivida ON recibos.IDAgente = v_premiosDivida.IDAgente AND recibos.IDCompanhia = v_premiosDivida.IDCompanhia AND recibos.IDRamo = v_premiosDivida.IDRamo And recibos.IDApolice = v_premiosDivida.IDApolice And recibos.IDRecibo = v_premiosDivida.IDRecibo"
             .formato = "N"
             .tamanho = 90
